@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lstViewDomain As System.Windows.Forms.ListView
+    Friend WithEvents butDomainSearch As System.Windows.Forms.Button
+    Friend WithEvents txtDomainSearch As System.Windows.Forms.TextBox
+    Friend WithEvents lblDomainSearch As System.Windows.Forms.Label
+    Friend WithEvents butDomainAdd As System.Windows.Forms.Button
+    Friend WithEvents colDomainName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colDomainFQDN As System.Windows.Forms.ColumnHeader
+    Friend WithEvents TreeViewOUs As System.Windows.Forms.TreeView
+    Friend WithEvents ImageListOU As System.Windows.Forms.ImageList
+    Friend WithEvents butOUrefresh As System.Windows.Forms.Button
+    Friend WithEvents picboxADOUs As System.Windows.Forms.PictureBox
+    Friend WithEvents butOUsAdd As System.Windows.Forms.Button
+    Friend WithEvents lblADOUSelectedPCs As System.Windows.Forms.Label
+    Friend WithEvents picboxADOUsUsers As System.Windows.Forms.PictureBox
+    Friend WithEvents picboxADOUsPCs As System.Windows.Forms.PictureBox
+    Friend WithEvents lblADou As System.Windows.Forms.Label
+    Friend WithEvents lblADOUSelectedUsers As System.Windows.Forms.Label
+    Friend WithEvents lblADOUnotes As System.Windows.Forms.Label
+    Friend WithEvents lblADusers As System.Windows.Forms.Label
+    Friend WithEvents lblADsite As System.Windows.Forms.Label
+    Friend WithEvents lblADdomain As System.Windows.Forms.Label
+    Friend WithEvents picboxADindividualSearch As System.Windows.Forms.PictureBox
+    Friend WithEvents lblADindCOMPUTERsearch As System.Windows.Forms.Label
+    Friend WithEvents lblADindTYPEsearch As System.Windows.Forms.Label
+    Friend WithEvents lblADindividual As System.Windows.Forms.Label
+    Friend WithEvents lblADindNAMEsearch As System.Windows.Forms.Label
+    Friend WithEvents butADindSearch As System.Windows.Forms.Button
+    Friend WithEvents txtADindNameSearch As System.Windows.Forms.TextBox
+    Friend WithEvents butADindividualAdd As System.Windows.Forms.Button
+    Friend WithEvents lstViewADindividual As System.Windows.Forms.ListView
+    Friend WithEvents colIndName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colIndDescription As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cmbADindSearch As System.Windows.Forms.ComboBox
+    Friend WithEvents colIndDomain As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colGroupDomain As System.Windows.Forms.ColumnHeader
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblAdvAppearance As System.Windows.Forms.Label
+    Friend WithEvents cmbBoxAdvStyle As System.Windows.Forms.ComboBox
+    Friend WithEvents lblAdvStyle As System.Windows.Forms.Label
+    Friend WithEvents picboxAdvDisplay As System.Windows.Forms.PictureBox
+    Friend WithEvents cmbBoxAdvAppearance As System.Windows.Forms.ComboBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents txtAdvFrom As System.Windows.Forms.TextBox
+    Friend WithEvents ChkAdvFrom As System.Windows.Forms.CheckBox
+    Friend WithEvents nUDAdvMinutes As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblAdvMinutes As System.Windows.Forms.Label
+    Friend WithEvents nUDAdvHours As System.Windows.Forms.NumericUpDown
+    Friend WithEvents lblAdvHours As System.Windows.Forms.Label
+    Friend WithEvents ChkAdvSound As System.Windows.Forms.CheckBox
+    Friend WithEvents lblAdvTitle As System.Windows.Forms.Label
+    Friend WithEvents txtAdvTitle As System.Windows.Forms.TextBox
+    Friend WithEvents ChkAdvOnTop As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,64 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ChkAdvAutoClose As System.Windows.Forms.CheckBox
+    Friend WithEvents lblAdvAutoClose As System.Windows.Forms.Label
+    Friend WithEvents SplitContainerSend As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainerSendLEFT As System.Windows.Forms.SplitContainer
+    Friend WithEvents SendTopPanel As System.Windows.Forms.Panel
+    Friend WithEvents lblSendTopSummary As System.Windows.Forms.Label
+    Friend WithEvents lblSendTopTitle As System.Windows.Forms.Label
+    Friend WithEvents GroupBoxSendMessage As System.Windows.Forms.GroupBox
+    Friend WithEvents rtbMessageSummary As System.Windows.Forms.RichTextBox
+    Friend WithEvents ImageListSummary As System.Windows.Forms.ImageList
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents butSendSEND As System.Windows.Forms.Button
+    Friend WithEvents ListViewSendTargets As System.Windows.Forms.ListView
+    Friend WithEvents colSendName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colSendType As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colSendDomain As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colSendDetail As System.Windows.Forms.ColumnHeader
+    Friend WithEvents rtbFrom As System.Windows.Forms.RichTextBox
+    Friend WithEvents rtbFootCarridge As System.Windows.Forms.RichTextBox
+    Friend WithEvents colIndSAM As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ChkAdvOverride As System.Windows.Forms.CheckBox
+    Friend WithEvents BackgroundWorkerSendMulticast As System.ComponentModel.BackgroundWorker
+    Friend WithEvents TestTimer As System.Windows.Forms.Timer
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents butSendSchedule As System.Windows.Forms.Button
+    Friend WithEvents butSendPreview As System.Windows.Forms.Button
+    Friend WithEvents CustomizeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContentsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IndexToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SearchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents butSiteManual As System.Windows.Forms.Button
+    Friend WithEvents lstViewGroups As System.Windows.Forms.ListView
+    Friend WithEvents colheadGroupName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colHeadGroupDescription As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colHeadGroupGuid As System.Windows.Forms.ColumnHeader
+    Friend WithEvents PreDefMainContextMenuStrip As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents PreDefConCreate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PreDefConEditDetails As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PreDefConEditNodes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PreDefConDelete As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PreDefConName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents butSaveTarget As System.Windows.Forms.Button
+    Friend WithEvents PredefinedGroupsPanel As System.Windows.Forms.Panel
+    Friend WithEvents SplitContainerPredefinedGroups As System.Windows.Forms.SplitContainer
+    Friend WithEvents butPredefDelete As System.Windows.Forms.Button
+    Friend WithEvents butPredefADD As System.Windows.Forms.Button
+    Friend WithEvents PreDefLstViewGroups As System.Windows.Forms.ListView
+    Friend WithEvents colPreDefName As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPreDefDesc As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colPreDefGUID As System.Windows.Forms.ColumnHeader
+    Friend WithEvents PreDefGroupBoxDetails As System.Windows.Forms.GroupBox
+    Friend WithEvents PreDefGroupPanelDetails As System.Windows.Forms.Panel
+    Friend WithEvents lblPredefGuid As System.Windows.Forms.Label
+    Friend WithEvents lnklblPreDefChangeDetails As System.Windows.Forms.LinkLabel
+    Friend WithEvents lblPreDefDesc As System.Windows.Forms.Label
+
+End Class
