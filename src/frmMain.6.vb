@@ -379,16 +379,6 @@ Partial Public Class frmMain
         Me.Cursor = Cursors.Default
     End Sub
 
-    ''' <summary>
-    ''' Backslash must be replaced first, or the "\" put in by the later replacements would be
-    ''' escaped again. For example "a(b" becomes "a\28b"; with "\" handled last it would become
-    ''' "a\5c28b".
-    ''' </summary>
-    Private Function EscapeLdapFilterValue(ByVal sValue As String) As String
-        'Escape the characters that have a meaning inside an LDAP search filter
-        Return sValue.Replace("\", "\5c").Replace("*", "\2a").Replace("(", "\28").Replace(")", "\29").Replace(ChrW(0), "\00")
-    End Function
-
     Private Sub ListComputersORUser(ByVal sFilter As String, ByVal sType As String)
         Dim iOUCount As Integer = 0
         Dim oDirEntry As DirectoryServices.DirectoryEntry

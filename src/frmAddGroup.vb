@@ -1,0 +1,3 @@
+Public Class frmAddGroup
+
+End Class

@@ -1,0 +1,3 @@
+Public Class frmAddSite
+
+End Class
