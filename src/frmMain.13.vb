@@ -474,7 +474,7 @@ Partial Public Class frmMain
             My.Computer.Registry.CurrentUser.CreateSubKey("Software\Talnono Design Studios\ClientOptions")
 
             Dim theDateBytes() As Byte
-            theDateBytes = My.Computer.Registry.GetValue("HKEY_Current_User\Software\Talnono Design Studios\ClientOptions\", rKey.ToString, Nothing)
+            theDateBytes = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Talnono Design Studios\ClientOptions\", rKey.ToString, Nothing)
             If Not theDateBytes Is Nothing Then
                 Dim Stm As MemoryStream
                 Dim Ser As System.Runtime.Serialization.Formatters.Binary.BinaryFormatter

@@ -1,0 +1,12 @@
+''' <summary>J1: the program's own start path.</summary>
+Public Class StartTests
+
+    <Fact>
+    Public Sub StartOpensFrmMainAsAnUntitledThirtyDayDemo()
+        Dim main As EvraFen.frmMain = Program.Main
+        Assert.Equal("EvraFen - Untitled", Program.UI(Function() main.Text))
+        Assert.Equal("30 Day Demo" & vbCrLf & "Remaining", Program.UI(Function() main.butTrafficLight.Text))
+        Assert.True(Program.UI(Function() main.Enabled))
+        Assert.Equal("example.local", main.gsCurrentDomain)
+    End Sub
+End Class
