@@ -185,8 +185,8 @@ Partial Public Class frmMain
             Select Case gMessageSettings.Appearance
                 Case "Instant"
                     frmPreview.Opacity = 1
-                    frmPreview.Location = gptFormEndPosition
                     frmPreview.Show()
+                    frmPreview.Location = gptFormEndPosition
                 Case Else
                     frmPreview.Show()
                     ' Location is set after Show, so the form is placed at the off-screen or start

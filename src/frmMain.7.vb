@@ -587,6 +587,42 @@ Partial Public Class frmMain
         Thegra.Dispose()
     End Sub
 
+    Private Sub picboxAdvDisplay_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picboxAdvDisplay.MouseDown
+        ' The Custom window is taken by its title bar.
+        If cmbBoxAdvStyle.Text = "Custom" AndAlso HoverOverRectangle(e.X, e.Y, gRectTitle) Then
+            gbMouseDown = True
+            gptMouseDown = e.Location
+        End If
+    End Sub
+
+    Private Sub picboxAdvDisplay_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picboxAdvDisplay.MouseMove
+        If gbMouseDown = True Then
+            ' An outline follows the mouse; the window stays until it is dropped.
+            gbIsDragging = True
+            gptMouseNow = e.Location
+            picboxAdvDisplay.Refresh()
+            Dim Thegra As Graphics = picboxAdvDisplay.CreateGraphics()
+            Thegra.DrawRectangle(gpenDashed, gshapeRectangle.X + gptMouseNow.X - gptMouseDown.X, gshapeRectangle.Y + gptMouseNow.Y - gptMouseDown.Y, gshapeRectangle.Width, gshapeRectangle.Height)
+            Thegra.Dispose()
+        End If
+    End Sub
+
+    Private Sub picboxAdvDisplay_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picboxAdvDisplay.MouseUp
+        If gbIsDragging = True Then
+            ' The window moves by the mouse offset and becomes the saved Custom rectangle.
+            gptMouseUp = e.Location
+            iXoff = gptMouseUp.X - gptMouseDown.X
+            iYoff = gptMouseUp.Y - gptMouseDown.Y
+            gshapeRectangle.Offset(iXoff, iYoff)
+            My.Settings.AdvCustomRectangle = gshapeRectangle
+            DrawRectangleWindow(gshapeRectangle)
+            picboxAdvDisplay.Refresh()
+            AlertDocumentChanged()
+        End If
+        gbMouseDown = False
+        gbIsDragging = False
+    End Sub
+
     Private Sub cmbBoxAdvStyle_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbBoxAdvStyle.SelectedIndexChanged
         Dim pointTopLeft As Point
         Dim pointBottomRight As Point
@@ -680,10 +716,10 @@ Partial Public Class frmMain
             ChkAdvOnTop.Enabled = True
             ChkAdvAutoClose.Enabled = True
             ChkAdvSound.Enabled = True
-            lblAdvHours.Enabled = True
-            lblAdvMinutes.Enabled = True
-            nUDAdvHours.Enabled = True
-            nUDAdvMinutes.Enabled = True
+            lblAdvHours.Enabled = ChkAdvAutoClose.Checked
+            lblAdvMinutes.Enabled = ChkAdvAutoClose.Checked
+            nUDAdvHours.Enabled = ChkAdvAutoClose.Checked
+            nUDAdvMinutes.Enabled = ChkAdvAutoClose.Checked
             lblAdvAppearance.Enabled = True
             cmbBoxAdvAppearance.Enabled = True
             ' Leaving balloon mode lifts the character limit that CountBalloonCharacters put on

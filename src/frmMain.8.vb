@@ -461,9 +461,9 @@ Partial Public Class frmMain
             ToolStripProgressBar.Value = 0
             lblBottomStatus.Text = "Ready"
 
-            ' The file name is the text after the last "\"; a path with no "\" gives the whole
-            ' path.
-            strSplitFile = Split(sFile, "\")
+            ' The file name is the text after the last folder separator; a path with none gives the
+            ' whole path.
+            strSplitFile = Split(sFile, Path.DirectorySeparatorChar)
             gsCurrentFileName = strSplitFile(strSplitFile.GetUpperBound(0)).ToString
             Text = "EvraFen - " & gsCurrentFileName
             ' This flag and the window title must be reset after every control above has been
@@ -688,7 +688,7 @@ Partial Public Class frmMain
         XmlW.Close()
 
         gsCurrentFilePath = sFileFullPath
-        strSplitFile = Split(sFileFullPath, "\")
+        strSplitFile = Split(sFileFullPath, Path.DirectorySeparatorChar)
         gsCurrentFileName = strSplitFile(strSplitFile.GetUpperBound(0)).ToString
         Me.Text = "EvraFen - " & gsCurrentFileName
         ToolStripProgressBar.Value = 0
