@@ -532,6 +532,7 @@ Partial Public Class frmMain
 
         If gbAutoSendMessage = True Then
             Application.Exit()
+            Return
         End If
 
         ' Only the Minutes and Seconds parts are shown. For example, a span of 1:02:05 reads "2

@@ -131,7 +131,7 @@ Partial Public Class frmMain
                 Select Case itm.SubItems(1).Text
                     Case "Computer"
                         If arrUnicastTargetList.Contains(itm.Text.ToUpper.ToString) = False Then
-                            arrUnicastTargetList.Add(itm.Text.ToString)
+                            arrUnicastTargetList.Add(itm.Text.ToUpper.ToString)
                         End If
                     Case "Group"
                         Dim groupMembers As New ActiveDirectory.ObjectQuery(itm.SubItems(3).Text.ToString, "computer")
@@ -590,6 +590,7 @@ Partial Public Class frmMain
         ' The log copy is named after the distribution GUID. The working copy is always
         ' Package.xml, and each send overwrites it.
         If bIsLog = True Then
+            Directory.CreateDirectory(gsMessageLogFilePath)
             sPath = gsMessageLogFilePath & gsDistGuid.ToString & ".xml"
         Else
             sPath = Application.UserAppDataPath & "\Package.xml"
