@@ -13,7 +13,8 @@ set +e
 bash "$ROOT/stubs/evrafen-host.sh" mono "$RUNNER" EvraFen.Tests.dll -noshadow -parallel none -appdomains denied "$@" 2>&1 | tee "$OUT"
 RC=${PIPESTATUS[0]}
 set -e
-# The runner's summary, as one plain line.
-grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$OUT" | tail -1 |
-  awk -F'[:,] *' '{ printf "%d passed, %d failed, %d skipped\n", $2-$4-$6-$8, $4+$6, $8 }'
-exit $RC
+# The runner's summary, as one plain line. Mono may crash in a Windows Forms finalizer while it
+# shuts down after the summary, so the verdict is the summary's, not mono's exit status.
+SUMMARY=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$OUT" | tail -1)
+[ -n "$SUMMARY" ] || { echo "0 passed, 1 failed (the runner ended with no summary, exit $RC)"; exit 1; }
+echo "$SUMMARY" | awk -F'[:,] *' '{ printf "%d passed, %d failed, %d skipped\n", $2-$6-$8, $4+$6, $8; exit ($4+$6 > 0) }'

@@ -16,6 +16,9 @@ Public NotInheritable Class Program
     ''' <summary>Texts of the message boxes answered so far (caption and message).</summary>
     Public Shared ReadOnly Messages As New List(Of String)
 
+    ''' <summary>frmMain's caption and traffic-light text as the start left them, before any test ran.</summary>
+    Public Shared StartTitle, StartTrafficLight As String
+
     Public Shared ReadOnly Property Main() As EvraFen.frmMain
         Get
             Start()
@@ -41,6 +44,8 @@ Public NotInheritable Class Program
             If Now > until Then Throw New TimeoutException("frmMain did not open")
         Loop While mMain Is Nothing
         mMain.Invoke(New MethodInvoker(Sub()
+                                           StartTitle = mMain.Text
+                                           StartTrafficLight = mMain.butTrafficLight.Text
                                            mTimer = New System.Windows.Forms.Timer()
                                            mTimer.Interval = 100
                                            mTimer.Start()
@@ -60,6 +65,7 @@ Public NotInheritable Class Program
     End Sub
 
     Private Shared Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+        mSeen.RemoveAll(Function(f) f.IsDisposed OrElse Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If f.Modal AndAlso f.Visible AndAlso Not mSeen.Contains(f) Then
                 Dim handler As Action(Of Form) = Nothing
@@ -72,7 +78,6 @@ Public NotInheritable Class Program
                 handler(f)
             End If
         Next
-        mSeen.RemoveAll(Function(f) f.IsDisposed OrElse Not f.Visible)
     End Sub
 
     ''' <summary>The caption and, for a message box, its message.</summary>

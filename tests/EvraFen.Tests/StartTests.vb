@@ -4,8 +4,8 @@ Public Class StartTests
     <Fact>
     Public Sub StartOpensFrmMainAsAnUntitledThirtyDayDemo()
         Dim main As EvraFen.frmMain = Program.Main
-        Assert.Equal("EvraFen - Untitled", Program.UI(Function() main.Text))
-        Assert.Equal("30 Day Demo" & vbCrLf & "Remaining", Program.UI(Function() main.butTrafficLight.Text))
+        Assert.Equal("EvraFen - Untitled", Program.StartTitle)
+        Assert.Equal("30 Day Demo" & vbCrLf & "Remaining", Program.StartTrafficLight)
         Assert.True(Program.UI(Function() main.Enabled))
         Assert.Equal("example.local", main.gsCurrentDomain)
     End Sub
