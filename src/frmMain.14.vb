@@ -102,7 +102,8 @@ Partial Public Class frmMain
                     ' The main form is disabled, dimmed and removed from the taskbar, so the
                     ' registration form is the only usable window.
                     Me.Enabled = False
-                    Me.ShowInTaskbar = False
+                    ' Under Mono this recreates the window: Load runs again and Exit cannot close it.
+                    If Environment.OSVersion.Platform <> PlatformID.Unix Then Me.ShowInTaskbar = False
                     Me.Opacity = 0.6
                     frmRegisterSEND.Show()
                     frmRegisterSEND.Focus()
@@ -247,11 +248,23 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripMenuItem1.Click
-        System.Diagnostics.Process.Start("http://www.vendor.example/EvraFen/UserGuide.pdf")
+        OpenWebAddress("http://www.vendor.example/EvraFen/UserGuide.pdf")
     End Sub
 
     Private Sub CheckForUpdatesToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CheckForUpdatesToolStripMenuItem.Click
-        System.Diagnostics.Process.Start(gsUpdatesURL.ToString())
+        OpenWebAddress(gsUpdatesURL.ToString())
+    End Sub
+
+    ''' <summary>
+    ''' Opens an address in the user's browser. Off Windows, Mono cannot start a bare address, so
+    ''' it is handed to xdg-open.
+    ''' </summary>
+    Public Sub OpenWebAddress(ByVal sURL As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", """" & sURL & """")
+        Else
+            System.Diagnostics.Process.Start(sURL)
+        End If
     End Sub
 
     ''' <summary>
@@ -481,13 +494,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub lnkADSiteWarning_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkADSiteWarning.LinkClicked
-        System.Diagnostics.Process.Start(gsMessageDeliveryModeExplained.ToString())
+        OpenWebAddress(gsMessageDeliveryModeExplained.ToString())
     End Sub
     Private Sub lnkADouWarning_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkADouWarning.LinkClicked
-        System.Diagnostics.Process.Start(gsMessageDeliveryModeExplained.ToString())
+        OpenWebAddress(gsMessageDeliveryModeExplained.ToString())
     End Sub
     Private Sub lnkADComputerWarning_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkADComputerWarning.LinkClicked
-        System.Diagnostics.Process.Start(gsMessageDeliveryModeExplained.ToString())
+        OpenWebAddress(gsMessageDeliveryModeExplained.ToString())
     End Sub
 
     Private Sub BackgroundWorkerSendUnicast_ProgressChanged(ByVal sender As Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorkerSendUnicast.ProgressChanged

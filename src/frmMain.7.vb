@@ -309,7 +309,7 @@ Partial Public Class frmMain
             If Result = MsgBoxResult.Yes Then
                 ' Only the error number and the application version go into the address, as the
                 ' prompt above promises.
-                System.Diagnostics.Process.Start("http://webform.talnono.example/errReport.aspx?errorcode=" & iErrNumber.ToString & "&ver=" & My.Application.Info.Version.ToString)
+                OpenWebAddress("http://webform.talnono.example/errReport.aspx?errorcode=" & iErrNumber.ToString & "&ver=" & My.Application.Info.Version.ToString)
             End If
         Else
             MessageBox.Show(sTextDescription & vbNewLine & vbNewLine & "Message: " & errMessage.Message.ToString & vbNewLine & "If you would like more Information/Help on this error please enable """ & "Error Reporting to Talnono Design Studios" & """ in General Options.", "EvraFen - Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

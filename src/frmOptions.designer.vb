@@ -811,7 +811,6 @@ Partial Class frmOptions
         'butApply
         '
         Me.butApply.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.butApply.Enabled = False
         Me.butApply.Location = New System.Drawing.Point(383, 408)
         Me.butApply.Name = "butApply"
         Me.butApply.Size = New System.Drawing.Size(75, 23)

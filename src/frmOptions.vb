@@ -123,14 +123,14 @@ Public Class frmOptions
     End Sub
 
     Private Sub lnkPurchase_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkPurchase.LinkClicked
-        System.Diagnostics.Process.Start(frmMain.gsPurchaseURL.ToString)
+        frmMain.OpenWebAddress(frmMain.gsPurchaseURL.ToString)
     End Sub
     Private Sub lnkClients_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkClients.LinkClicked
-        System.Diagnostics.Process.Start(frmMain.gsPurchaseURL.ToString)
+        frmMain.OpenWebAddress(frmMain.gsPurchaseURL.ToString)
     End Sub
 
     Private Sub lnkFurtherInfo_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkFurtherInfo.LinkClicked
-        System.Diagnostics.Process.Start(frmMain.gsLicenseURL.ToString)
+        frmMain.OpenWebAddress(frmMain.gsLicenseURL.ToString)
     End Sub
 
     Private Sub txtTermixID_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTermixID.KeyDown
@@ -383,7 +383,7 @@ Public Class frmOptions
 
     Private Sub lnkOptionsMDM_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkOptionsMDM.LinkClicked
         'Provides a link to an explanation of the Message Delivery Modes
-        System.Diagnostics.Process.Start(frmMain.gsMessageDeliveryModeExplained.ToString)
+        frmMain.OpenWebAddress(frmMain.gsMessageDeliveryModeExplained.ToString)
     End Sub
 
     Private Sub frmOptions_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -31,7 +31,7 @@ Public Class frmRegisterSEND
 
         Me.TopMost = False
         ' TopMost is cleared first so the browser can open above this dialog.
-        Process.Start(frmMain.gsPurchaseURL.ToString())
+        frmMain.OpenWebAddress(frmMain.gsPurchaseURL.ToString())
 
     End Sub
 
