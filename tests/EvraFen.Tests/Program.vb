@@ -36,13 +36,14 @@ Public NotInheritable Class Program
         mThread.IsBackground = True
         mThread.Start()
         Dim until As Date = Now.AddSeconds(120)
+        ' The splash screen closes once frmMain's Load has ended.
+        Dim forms() As Form
         Do
             Thread.Sleep(200)
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                If TypeOf f Is EvraFen.frmMain AndAlso f.Visible Then mMain = DirectCast(f, EvraFen.frmMain)
-            Next
+            forms = Application.OpenForms.Cast(Of Form).ToArray()
             If Now > until Then Throw New TimeoutException("frmMain did not open")
-        Loop While mMain Is Nothing
+        Loop Until forms.Any(Function(f) TypeOf f Is EvraFen.frmMain AndAlso f.Visible) AndAlso Not forms.Any(Function(f) TypeOf f Is EvraFen.SplashScreen)
+        mMain = forms.OfType(Of EvraFen.frmMain).First()
         mMain.Invoke(New MethodInvoker(Sub()
                                            StartTitle = mMain.Text
                                            StartTrafficLight = mMain.butTrafficLight.Text
