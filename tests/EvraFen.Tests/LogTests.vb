@@ -88,11 +88,6 @@ Public Class LogTests
         Return Application.OpenForms.OfType(Of frmSend)().Any(Function(f) f.Visible)
     End Function
 
-    Private Shared Function Received(ByVal computer As String) As String
-        Dim log As String = Path.Combine(Environment.GetEnvironmentVariable("EVRAFEN_RUN_DIR"), computer, "received.log")
-        Return If(File.Exists(log), File.ReadAllText(log), "")
-    End Function
-
     ''' <summary>
     ''' Answers Mono's SaveFileDialog (a modal CommonDialog+DialogForm) as a user does: types the file name
     ''' and clicks Save, after this timer tick, so that the question Save asks can be answered too.
@@ -218,7 +213,7 @@ Public Class LogTests
         Program.CallMain("butLogResend_Click", mMain, EventArgs.Empty)
         Dim newId As String = mMain.gsDistGuid
         Assert.NotEqual(oldId, newId)
-        Assert.True(Program.WaitFor(Function() Not Sending() AndAlso File.Exists(mFolder & newId & ".xml") AndAlso Received("ws003").Contains("multicast " & newId & " Resend drill 1 MD5 OK")))
+        Assert.True(Program.WaitFor(Function() Not Sending() AndAlso File.Exists(mFolder & newId & ".xml") AndAlso Program.Received("ws003").Contains("multicast " & newId & " Resend drill 1 MD5 OK")))
         Assert.Equal({"WS002", "WS004"}, Column(mMain.lstViewTargets, 0))
         Program.UI(Sub()
                        Assert.Equal("Resend drill", mMain.txtAdvTitle.Text)
@@ -237,7 +232,7 @@ Public Class LogTests
                                                     Return Application.OpenForms.OfType(Of frmSend)().Single().lblRecall.Visible
                                                 End Function)
         Dim newId As String = mMain.gsDistGuid
-        Assert.True(Program.WaitFor(Function() Not Sending() AndAlso Received("ws002").Contains("multicast " & newId & " Recall drill 1 MD5 OK")))
+        Assert.True(Program.WaitFor(Function() Not Sending() AndAlso Program.Received("ws002").Contains("multicast " & newId & " Recall drill 1 MD5 OK")))
         Assert.True(recallLabel)
         Assert.Contains("<MessageIsRecalled>" & oldId & "</MessageIsRecalled>", File.ReadAllText(Path.Combine(Environment.GetEnvironmentVariable("EVRAFEN_RUN_DIR"), "ws002", "multicast", newId & ".xml")))
         Assert.Equal({mFolder & oldId & ".xml"}, Directory.GetFiles(mFolder))

@@ -118,6 +118,12 @@ Public NotInheritable Class Program
                   End Function)
     End Function
 
+    ''' <summary>What the ACE Client stand-in of a computer (ws002, ws003) has logged so far.</summary>
+    Public Shared Function Received(ByVal computer As String) As String
+        Dim log As String = Path.Combine(Environment.GetEnvironmentVariable("EVRAFEN_RUN_DIR"), computer, "received.log")
+        Return If(File.Exists(log), File.ReadAllText(log), "")
+    End Function
+
     ''' <summary>Waits until the condition, read on the UI thread, holds.</summary>
     Public Shared Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 60) As Boolean
         Dim until As Date = Now.AddSeconds(seconds)

@@ -55,11 +55,10 @@ Public Class SendTests
 
     ''' <summary>The receiver's received.log line holding text (a GUID or a title), once it is there.</summary>
     Private Shared Function Received(ByVal ws As String, ByVal text As String, Optional ByVal seconds As Integer = 20) As String
-        Dim log As String = Path.Combine(Environment.GetEnvironmentVariable("EVRAFEN_RUN_DIR"), ws, "received.log")
         Dim line As String = Nothing
         Dim until As Date = Now.AddSeconds(seconds)
         Do
-            If File.Exists(log) Then line = File.ReadAllLines(log).FirstOrDefault(Function(l) l.Contains(text))
+            line = Program.Received(ws).Split(CChar(vbLf)).FirstOrDefault(Function(l) l.Contains(text))
             If line IsNot Nothing OrElse Now > until Then Return line
             Threading.Thread.Sleep(200)
         Loop
