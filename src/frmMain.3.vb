@@ -199,10 +199,10 @@ Partial Public Class frmMain
 
     Private Sub rtbAlert_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rtbAlert.SelectionChanged
         ' Make sure buttons reflect current font style
-        butColour.BackColor = rtbAlert.SelectionColor
         ' SelectionFont is Nothing for a mixed-font selection, so reading Style throws and the
         ' remaining buttons keep their previous state.
         Try
+            butColour.BackColor = rtbAlert.SelectionColor
             ' Set state of character attributes buttons
             If rtbAlert.SelectionFont.Style = FontStyle.Bold Then
                 butBold.Checked = True

@@ -98,6 +98,27 @@ Public Class MessageTests
     End Sub
 
     <Fact>
+    Public Sub ReturnAfterBoldTextAtTheEndKeepsTheToolbarFollowingTheCaret()
+        Program.UI(Sub()
+                       Main.rtbAlert.Clear()
+                       Main.rtbAlert.Text = "Hello world"
+                       Main.rtbAlert.Select(6, 5)
+                   End Sub)
+        Program.CallMain("butBold_Click", Nothing, EventArgs.Empty)
+        Program.UI(Sub()
+                       ' The keys End and Return, as the text box gets them.
+                       Dim wndProc As MethodInfo = GetType(RichTextBox).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
+                       wndProc.Invoke(Main.rtbAlert, New Object() {Message.Create(Main.rtbAlert.Handle, &H100, New IntPtr(Keys.End), IntPtr.Zero)})
+                       wndProc.Invoke(Main.rtbAlert, New Object() {Message.Create(Main.rtbAlert.Handle, &H102, New IntPtr(13), IntPtr.Zero)})
+                       Assert.Equal("Hello world" & vbLf, Main.rtbAlert.Text)
+                       Main.rtbAlert.Select(0, 1)
+                       Assert.False(Main.butBold.Checked)
+                       Main.rtbAlert.Select(7, 1)
+                       Assert.True(Main.butBold.Checked)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub InsertingAFileThatIsNoPictureSaysSo()
         Dim bad As String = Path.Combine(NewFolder(), "bad.jpg")
         File.WriteAllText(bad, "not a picture")
