@@ -58,14 +58,19 @@ Public Class MessageTests
 
     ' ---- J3 editor ----
 
-    <Fact>
-    Public Sub BoldButtonMakesTheSelectionBoldAndTheToolbarFollowsIt()
+    ''' <summary>"Hello world", with "world" made bold by the B button.</summary>
+    Private Shared Sub BoldWorld()
         Program.UI(Sub()
                        Main.rtbAlert.Clear()
                        Main.rtbAlert.Text = "Hello world"
                        Main.rtbAlert.Select(6, 5)
                    End Sub)
         Program.CallMain("butBold_Click", Nothing, EventArgs.Empty)
+    End Sub
+
+    <Fact>
+    Public Sub BoldButtonMakesTheSelectionBoldAndTheToolbarFollowsIt()
+        BoldWorld()
         Program.CallMain("butCentre_Click", Nothing, EventArgs.Empty)
         Program.UI(Sub()
                        Main.rtbAlert.Select(0, 1)
@@ -99,12 +104,7 @@ Public Class MessageTests
 
     <Fact>
     Public Sub ReturnAfterBoldTextAtTheEndKeepsTheToolbarFollowingTheCaret()
-        Program.UI(Sub()
-                       Main.rtbAlert.Clear()
-                       Main.rtbAlert.Text = "Hello world"
-                       Main.rtbAlert.Select(6, 5)
-                   End Sub)
-        Program.CallMain("butBold_Click", Nothing, EventArgs.Empty)
+        BoldWorld()
         Program.UI(Sub()
                        ' The keys End and Return, as the text box gets them.
                        Dim wndProc As MethodInfo = GetType(RichTextBox).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic)
