@@ -245,6 +245,7 @@ Public Class ActiveDirectory
             Finally
                 deDomain = Nothing
                 dsSearcher = Nothing
+                If rsResultSet IsNot Nothing Then rsResultSet.Dispose()
                 rsResultSet = Nothing
             End Try
         End Sub
@@ -362,6 +363,7 @@ Public Class ActiveDirectory
             Finally
                 deOU = Nothing
                 dsOUSearcher = Nothing
+                If rsOuResult IsNot Nothing Then rsOuResult.Dispose()
                 rsOuResult = Nothing
             End Try
         End Sub

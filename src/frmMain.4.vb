@@ -28,6 +28,7 @@ Partial Public Class frmMain
         Dim iGroupCounter As Integer
         Dim sName As String
         Dim sDescription As String
+        Dim lvGroupItem As ListViewItem
 
         Try
             deBase = New DirectoryEntry("LDAP://" & sDomain) 'Base Domain
@@ -68,9 +69,8 @@ Partial Public Class frmMain
             End If
 
             If iQueryCount > 0 Then 'If Results, list in ListView
-                ' Items(iGroupCounter) addresses the row just added only if the list started
-                ' empty and every earlier result added exactly one row. The search handler
-                ' clears the list before calling.
+                ' Columns go to the row that Items.Add returned, so a result that failed
+                ' before its row was added does not shift the later rows.
                 For iGroupCounter = 0 To (iQueryCount - 1) Step 1 'Start looping through result collection
                     Try
                         WriteToDebugLog("[" & iGroupCounter.ToString & "]") 'List counter
@@ -79,25 +79,25 @@ Partial Public Class frmMain
                         ' "CN=Sales". Substring(3) leaves "Sales".
                         WriteToDebugLog("Name: " & srcResult.Item(iGroupCounter).GetDirectoryEntry.Name.Substring(3).ToString) 'List Name
                         WriteToDebugLog("distinguishedName: " & srcResult.Item(iGroupCounter).GetDirectoryEntry.Properties("distinguishedName").Value.ToString) 'List the distinguishedName
-                        lstViewADUser.Items.Add(srcResult.Item(iGroupCounter).GetDirectoryEntry.Name.Substring(3).ToString, 0) 'Add Group Name to List and Set Icon
+                        lvGroupItem = lstViewADUser.Items.Add(srcResult.Item(iGroupCounter).GetDirectoryEntry.Name.Substring(3).ToString, 0) 'Add Group Name to List and Set Icon
                         ' Under late binding, a missing Description (Value is Nothing)
                         ' compares equal to "". This branch therefore covers both absent and
                         ' empty values and never calls ToString on Nothing.
                         If srcResult.Item(iGroupCounter).GetDirectoryEntry.Properties("Description").Value = "" Then  'Test for descriptionot present
-                            lstViewADUser.Items(iGroupCounter).SubItems.Add("") 'Create blank listview Description
+                            lvGroupItem.SubItems.Add("") 'Create blank listview Description
                             WriteToDebugLog("Description Blank")
                         Else 'If something exists, add to ListView
                             sDescription = srcResult.Item(iGroupCounter).GetDirectoryEntry.Properties("Description").Value.ToString 'Set Description to variable
-                            lstViewADUser.Items(iGroupCounter).SubItems.Add(sDescription) 'Add to ListView
+                            lvGroupItem.SubItems.Add(sDescription) 'Add to ListView
                             WriteToDebugLog("Description: " & sDescription.ToString)
                         End If
                         ' This column shows gsCurrentDomain, not sDomain, so it is only
                         ' correct when callers pass gsCurrentDomain, as every caller in this
                         ' form does.
-                        lstViewADUser.Items(iGroupCounter).SubItems.Add(gsCurrentDomain) 'Add Domain
+                        lvGroupItem.SubItems.Add(gsCurrentDomain) 'Add Domain
                         WriteToDebugLog("Domain: " & gsCurrentDomain.ToString)
                         sName = srcResult.Item(iGroupCounter).GetDirectoryEntry.Properties("distinguishedName").Value.ToString 'Add Location
-                        lstViewADUser.Items(iGroupCounter).SubItems.Add(sName.ToString)
+                        lvGroupItem.SubItems.Add(sName.ToString)
 
                         WriteToDebugLog("Status Bar: [Current " & ToolStripProgressBar.Value.ToString & "/Will Be " & (ToolStripProgressBar.Value + 1).ToString & "] Max " & ToolStripProgressBar.Maximum.ToString) 'Write Progress Bar Status to log
                         ToolStripProgressBar.Value += 1 'Update Progress Bar
@@ -119,6 +119,7 @@ Partial Public Class frmMain
             Me.Cursor = Cursors.Default
             deBase = Nothing
             dsSearcher = Nothing
+            If srcResult IsNot Nothing Then srcResult.Dispose()
             srcResult = Nothing
         End Try
     End Sub
@@ -432,6 +433,7 @@ Partial Public Class frmMain
             'Clean Up
             deConfiguration = Nothing
             dsConfigSearch = Nothing
+            If srcResultsSite IsNot Nothing Then srcResultsSite.Dispose()
             srcResultsSite = Nothing
             deBase = Nothing
 
@@ -693,6 +695,7 @@ Partial Public Class frmMain
             lblBottomStatus.Text = "Ready" 'Set Status Bar Text
             Me.Cursor = Cursors.Default 'Change Cursor Back To Normal
 
+            If srcResults IsNot Nothing Then srcResults.Dispose()
             srcResults = Nothing
             deBase = Nothing
             deConfigurationPartitions = Nothing

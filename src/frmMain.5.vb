@@ -59,6 +59,7 @@ Partial Public Class frmMain
         Finally
             dirEntry = Nothing
             dirSearcher = Nothing
+            If searchResults IsNot Nothing Then searchResults.Dispose()
             searchResults = Nothing
         End Try
         WriteToDebugLog("Function:  IsActiveDirectoryAvailable() is Returning: TRUE")
@@ -227,6 +228,7 @@ Partial Public Class frmMain
         Finally
             dirEntry = Nothing
             dirSearcher = Nothing
+            If searchResults IsNot Nothing Then searchResults.Dispose()
             searchResults = Nothing
         End Try
         Return "FAILED"
@@ -280,6 +282,7 @@ Partial Public Class frmMain
                 .PageSize = 250
                 .SearchScope = SearchScope.Subtree
             End With
+            searchResults.Dispose()
             searchResults = dirSearcher.FindAll
             searchResultsCounter = searchResults.Count
             WriteToDebugLog("Query Count: " & searchResultsCounter.ToString)
@@ -293,6 +296,7 @@ Partial Public Class frmMain
         Finally
             dirEntry = Nothing
             dirSearcher = Nothing
+            If searchResults IsNot Nothing Then searchResults.Dispose()
             searchResults = Nothing
             WriteToDebugLog("gsComputerObjectGUID: " & gsComputerObjectGUID.ToString)
             WriteToDebugLog("gsUserObjectGUID: " & gsUserObjectGUID.ToString)
@@ -464,6 +468,7 @@ Partial Public Class frmMain
         Finally
             ToolStripProgressBar.Value = 0
             lblBottomStatus.Text = "Ready"
+            If searchResults IsNot Nothing Then searchResults.Dispose()
             searchResults = Nothing
             dirEntry = Nothing
         End Try
@@ -517,6 +522,7 @@ Partial Public Class frmMain
                 .PageSize = 250
                 .SearchScope = SearchScope.Subtree
             End With
+            searchResults.Dispose()
             searchResults = dirSearcher.FindAll
             iUbound = searchResults.Count
             ' The progress bar is reset for the second search because its count differs from the
@@ -541,6 +547,7 @@ Partial Public Class frmMain
         Finally
             ToolStripProgressBar.Value = 0
             lblBottomStatus.Text = "Ready"
+            If searchResults IsNot Nothing Then searchResults.Dispose()
             searchResults = Nothing
             dirEntry = Nothing
         End Try

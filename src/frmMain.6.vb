@@ -50,6 +50,7 @@ Partial Public Class frmMain
         Finally
             oDirEntry = Nothing
             oDirSearcher = Nothing
+            If OUItems IsNot Nothing Then OUItems.Dispose()
             OUItems = Nothing
         End Try
         Return iAnswer
@@ -428,6 +429,7 @@ Partial Public Class frmMain
                     If iOUCount > 0 Then
                         Dim sDescription As String
                         Dim iRowNumber As Integer
+                        Dim lvRow As ListViewItem
                         For iRowNumber = 0 To iOUCount - 1
                             Try
                                 WriteToDebugLog("[" & iRowNumber.ToString & "]")
@@ -436,21 +438,21 @@ Partial Public Class frmMain
                                 ' "CN=" and leaves "PC01".
                                 WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString)
                                 'Add Computer Name
-                                lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString, 4) 'picComputer
+                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString, 4) 'picComputer
                                 'Add Description
                                 If OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
                                     ' An unset Description is Nothing, and VB's = treats Nothing
                                     ' as equal to "". That case lands here, and ToString is never
                                     ' called on Nothing.
-                                    lstViewADindividual.Items(iRowNumber).SubItems.Add("")
+                                    lvRow.SubItems.Add("")
                                     WriteToDebugLog("Description Blank")
                                 Else
                                     sDescription = OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value.ToString
-                                    lstViewADindividual.Items(iRowNumber).SubItems.Add(sDescription)
+                                    lvRow.SubItems.Add(sDescription)
                                     WriteToDebugLog("Description: " & sDescription.ToString)
                                 End If
                                 'Add Domain
-                                lstViewADindividual.Items(iRowNumber).SubItems.Add(gsCurrentDomain)
+                                lvRow.SubItems.Add(gsCurrentDomain)
                                 WriteToDebugLog("Domain: " & gsCurrentDomain.ToString)
                                 WriteToDebugLog("Status Bar: [Current " & ToolStripProgressBar.Value.ToString & "/Will Be " & (ToolStripProgressBar.Value + 1).ToString & "] Max " & ToolStripProgressBar.Maximum.ToString)
                                 ' The bar advances only for rows that finish without an error.
@@ -465,34 +467,36 @@ Partial Public Class frmMain
                     If iOUCount > 0 Then
                         Dim sDescription As String, sSAMAccountName As String
                         Dim iRowNumber As Integer
+                        Dim lvRow As ListViewItem
                         For iRowNumber = 0 To iOUCount - 1
+                            lvRow = Nothing
                             Try
                                 WriteToDebugLog("[" & iRowNumber.ToString & "]")
                                 WriteToDebugLog(OUItems(iRowNumber).GetDirectoryEntry.Path.ToString)
                                 WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString)
                                 'Add Username
-                                lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString, 5) 'picUser
+                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString, 5) 'picUser
                                 'Add Description
                                 If OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
-                                    lstViewADindividual.Items(iRowNumber).SubItems.Add("")
+                                    lvRow.SubItems.Add("")
                                     WriteToDebugLog("Description Blank")
                                 Else
                                     sDescription = OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value.ToString
-                                    lstViewADindividual.Items(iRowNumber).SubItems.Add(sDescription)
+                                    lvRow.SubItems.Add(sDescription)
                                     WriteToDebugLog("Description: " & sDescription.ToString)
                                 End If
                                 'Add Domain
-                                lstViewADindividual.Items(iRowNumber).SubItems.Add(gsCurrentDomain)
+                                lvRow.SubItems.Add(gsCurrentDomain)
                                 WriteToDebugLog("Domain: " & gsCurrentDomain.ToString)
                                 'Add sAMAccount
                                 sSAMAccountName = OUItems(iRowNumber).GetDirectoryEntry.Properties("sAMAccountName").Value.ToString
-                                lstViewADindividual.Items(iRowNumber).SubItems.Add(sSAMAccountName)
+                                lvRow.SubItems.Add(sSAMAccountName)
                                 WriteToDebugLog("sAMAccountName: " & sSAMAccountName.ToString)
                                 WriteToDebugLog("Status Bar: [Current " & ToolStripProgressBar.Value.ToString & "/Will Be " & (ToolStripProgressBar.Value + 1).ToString & "] Max " & ToolStripProgressBar.Maximum.ToString)
                                 ToolStripProgressBar.Value += 1
                             Catch exInner As Exception
                                 WriteToDebugLog("Error Processing User: [" & iRowNumber.ToString & "] Error " & exInner.Message.ToString)
-                                lstViewADindividual.Items(iRowNumber).Remove()
+                                If lvRow IsNot Nothing Then lvRow.Remove()
                             End Try
                         Next iRowNumber
                     End If
@@ -508,6 +512,7 @@ Partial Public Class frmMain
             lstViewADindividual.EndUpdate()
             oDirEntry = Nothing
             oDirSearcher = Nothing
+            If OUItems IsNot Nothing Then OUItems.Dispose()
             OUItems = Nothing
         End Try
     End Sub

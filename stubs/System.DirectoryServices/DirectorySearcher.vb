@@ -39,6 +39,7 @@ Public Class DirectorySearcher
 End Class
 
 Public Class SearchResultCollection
+    Implements IDisposable
     Private ReadOnly Results As List(Of SearchResult)
 
     Friend Sub New(ByVal results As List(Of SearchResult))
@@ -56,6 +57,11 @@ Public Class SearchResultCollection
             Return Results(index)
         End Get
     End Property
+
+    ''' <summary>Releases the results (ADSI's hold a search handle; these only a list).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Results.Clear()
+    End Sub
 End Class
 
 Public Class SearchResult

@@ -213,6 +213,34 @@ Public Class DirectoryTests
         Assert.Equal({"WS003|Computer|example.local|Computer Account", "Bob Brown|User|example.local|bbrown", "WS009|Computer|example.local|Computer Account"}, Rows(Main.lstViewTargets))
     End Sub
 
+    ''' <summary>
+    ''' A group or user that fails while its row is made (here one lacking an attribute the row reads, as an
+    ''' attribute the logon may not read is left out) is not listed, and the rows after it keep their own columns.
+    ''' </summary>
+    <Fact>
+    Public Sub AnEntryThatFailsLeavesTheRowsAfterItWhole()
+        Dim entries() As String = {"group|Group|Audit Bad|", "group|Group|Audit Good|distinguishedName: CN=Audit Good,OU=IT,DC=example,DC=local", "user|Person|Audit Clerk A|", "user|Person|Audit Clerk B|sAMAccountName: aclerkb"}
+        LdapChanges(String.Join(vbLf, entries.Select(Function(e) e.Split("|"c)).Select(Function(e) "dn: CN=" & e(2) & ",OU=IT,DC=example,DC=local" & vbLf & "changetype: add" & vbLf &
+            "objectClass: " & e(0) & vbLf & "objectClass: adObject" & vbLf & "cn: " & e(2) & vbLf & "name: " & e(2) & vbLf & "objectCategoryName: " & e(1) & vbLf & "description: Audit" & vbLf & If(e(3) = "", "", e(3) & vbLf))))
+        Try
+            ShowTargetTab(tab:=Main.adGroupsTab)
+            Program.UI(Sub() Main.txtADUserSearch.Text = "Audit")
+            Program.CallMain("butADUserSearch_Click", Nothing, EventArgs.Empty)
+            ' The server gives the distinguishedName it was sent in its own case.
+            Assert.Equal("Audit Good|Audit|example.local|CN=Audit Good,OU=IT,DC=example,DC=local", Rows(Main.lstViewADUser).Single(), ignoreCase:=True)
+
+            ShowTargetTab(tab:=Main.adCompUserTab)
+            Program.UI(Sub()
+                           Main.cmbADindSearch.Text = "Users (Search via Name)"
+                           Main.txtADindNameSearch.Text = "Audit"
+                       End Sub)
+            Program.CallMain("butADindSearch_Click", Nothing, EventArgs.Empty)
+            Assert.Equal({"Audit Clerk B|Audit|example.local|aclerkb"}, Rows(Main.lstViewADindividual))
+        Finally
+            LdapChanges(String.Join(vbLf, entries.Select(Function(e) "dn: CN=" & e.Split("|"c)(2) & ",OU=IT,DC=example,DC=local" & vbLf & "changetype: delete" & vbLf)))
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("Computer", "", "", "No Computer Name was entered")>
     <InlineData("User", "", "dgrey", "No Name was entered for the User")>
@@ -288,8 +316,12 @@ Public Class DirectoryTests
 
     ''' <summary>Changes the group "EvraFen Authorised" on the stand-in's server as its administrator.</summary>
     Private Shared Sub Ldap(ParamArray lines() As String)
-        Run("ldapmodify", "-x -H ldap://127.0.0.1:389 -D CN=admin,DC=example,DC=local -w secret",
-            "dn: CN=EvraFen Authorised,CN=Users,DC=example,DC=local" & vbLf & "changetype: modify" & vbLf & String.Join(vbLf, lines) & vbLf)
+        LdapChanges("dn: CN=EvraFen Authorised,CN=Users,DC=example,DC=local" & vbLf & "changetype: modify" & vbLf & String.Join(vbLf, lines) & vbLf)
+    End Sub
+
+    ''' <summary>Applies LDIF change records on the stand-in's server as its administrator.</summary>
+    Private Shared Sub LdapChanges(ByVal ldif As String)
+        Run("ldapmodify", "-x -H ldap://127.0.0.1:389 -D CN=admin,DC=example,DC=local -w secret", ldif)
     End Sub
 
     Private Shared Function Run(ByVal exe As String, ByVal args As String, ByVal input As String) As String
