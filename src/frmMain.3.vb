@@ -4,9 +4,9 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        'This code persists the current Form Location when the Form is closed
+        'This code persists the Form Location of the normal window state when the Form is closed
 
-        My.Settings.FormLocation = Me.Location
+        My.Settings.FormLocation = If(Me.WindowState = FormWindowState.Normal, Me.Location, Me.RestoreBounds.Location)
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -69,7 +69,9 @@ Partial Public Class frmMain
                 Select Case MessageBox.Show("EvraFen was not able to access Active Directory information.  Most of the live targeting features of EvraFen will be unavailable without Active Directory.  Do you wish to continue?", "EvraFen - Information", MessageBoxButtons.YesNo, MessageBoxIcon.Information)
                     Case DialogResult.Yes
                     Case Else
+                        ' Exit only asks the message loop to end, so the rest of Load is skipped here.
                         Application.Exit()
+                        Exit Sub
                 End Select
             End If
         End If
@@ -204,17 +206,17 @@ Partial Public Class frmMain
         Try
             butColour.BackColor = rtbAlert.SelectionColor
             ' Set state of character attributes buttons
-            If rtbAlert.SelectionFont.Style = FontStyle.Bold Then
+            If rtbAlert.SelectionFont.Bold Then
                 butBold.Checked = True
             Else
                 butBold.Checked = False
             End If
-            If rtbAlert.SelectionFont.Style = FontStyle.Italic Then
+            If rtbAlert.SelectionFont.Italic Then
                 butItalic.Checked = True
             Else
                 butItalic.Checked = False
             End If
-            If rtbAlert.SelectionFont.Style = FontStyle.Underline Then
+            If rtbAlert.SelectionFont.Underline Then
                 butUnderline.Checked = True
             Else
                 butUnderline.Checked = False

@@ -269,8 +269,6 @@ Partial Public Class frmMain
         Dim sAlertTitleDetail As String
 
         Try
-            gsCurrentFilePath = sFile
-
             Me.Cursor = Cursors.WaitCursor
             ' The 3 passed here matches the three increments below; adding or removing a step
             ' means changing both.
@@ -461,6 +459,7 @@ Partial Public Class frmMain
             ToolStripProgressBar.Value = 0
             lblBottomStatus.Text = "Ready"
 
+            gsCurrentFilePath = sFile
             ' The file name is the text after the last folder separator; a path with none gives the
             ' whole path.
             strSplitFile = Split(sFile, Path.DirectorySeparatorChar)
@@ -472,6 +471,7 @@ Partial Public Class frmMain
             gbHasDocumentChanged = False
 
         Catch ex As Exception
+            lstViewTargets.EndUpdate()
             LogError(ex, "LoadMessageFile", 101293, "An error occured loading the Message Log File.", False)
         End Try
 

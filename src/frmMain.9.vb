@@ -445,10 +445,11 @@ Partial Public Class frmMain
 
     'This is the part of the worker thread that completes when the Background Thread has completed
     Private Sub BackgroundWorkerSend_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorkerSendMulticast.RunWorkerCompleted
-        ' This handler is wired only to the multicast worker.
-        gUdpClient.DropMulticastGroup(gMulticastGroupAddress)
-
+        ' This handler is wired only to the multicast worker. A worker that failed or was
+        ' cancelled may have no client, or one that is closed or never joined; closing it leaves
+        ' the group as well.
         If gUdpClient IsNot Nothing Then
+            If Not e.Cancelled Then gUdpClient.DropMulticastGroup(gMulticastGroupAddress)
             gUdpClient.Close() 'Close the Multicast Group
         End If
 

@@ -33,7 +33,7 @@ Public Class frmOptions
         End If
 
         ' Set the Predefined Group Files path
-        If txtPredefinedGroupPath.Text.Substring(txtPredefinedGroupPath.Text.Length - 1, 1) = "\" Then
+        If txtPredefinedGroupPath.Text.EndsWith("\") Then
             ' It does all is good
         Else
             ' Need to put on the final Slash
@@ -48,7 +48,7 @@ Public Class frmOptions
         frmMain.gsPredefinedGroupFilePath = txtPredefinedGroupPath.Text.ToString
 
         ' Set the Message Log path
-        If txtMessageLogPath.Text.Substring(txtMessageLogPath.Text.Length - 1, 1) = "\" Then
+        If txtMessageLogPath.Text.EndsWith("\") Then
             ' It does all is good
         Else
             ' Need to put on the final Slash

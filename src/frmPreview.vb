@@ -23,6 +23,8 @@ Public Class frmPreview
       Return
     End If
 
+    ' The handle of the browser started by an earlier click is released first.
+    If piExplore IsNot Nothing Then piExplore.Dispose()
     piExplore = Process.Start("iexplore.exe", """" & linkUri.AbsoluteUri & """")
 
   End Sub

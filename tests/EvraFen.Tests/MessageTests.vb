@@ -313,6 +313,25 @@ Public Class MessageTests
         End Try
     End Sub
 
+    ''' <summary>A message file that fails part way through opening leaves Save writing to the message that was open.</summary>
+    <Fact>
+    Public Sub SaveAfterAFileFailedToOpenWritesTheOpenMessage()
+        Dim folder As String = NewFolder()
+        Dim good As String = Path.Combine(folder, "good.alt")
+        Dim broken As String = Path.Combine(folder, "broken.alt")
+        Program.UI(Sub() Main.rtbAlert.Text = "First")
+        Program.CallMain("WriteMessageFile", good)
+        ' Without its AutoCloseCheck the second file stops loading after its message text was read.
+        IO.File.WriteAllText(broken, System.Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(good).Replace("First", "Second"), "<AutoCloseCheck>[^<]*</AutoCloseCheck>", ""))
+        Dim brokenText As String = IO.File.ReadAllText(broken)
+        Program.Answer(DialogResult.No)
+        Program.CallMain("LoadMessageFile", broken)
+        Assert.Equal("EvraFen - good.alt", Program.UI(Function() Main.Text.TrimEnd("*"c).TrimEnd()))
+        Program.CallMain("SaveMessageFile")
+        Assert.Equal(brokenText, IO.File.ReadAllText(broken))
+        Assert.Contains("Second", IO.File.ReadAllText(good))
+    End Sub
+
     <Fact>
     Public Sub EmptyTitleAndFromAreKeptAsMarkersAndTheExpiryDateExactly()
         Dim file As String = Path.Combine(NewFolder(), "markers.alt")

@@ -116,6 +116,23 @@ Public Class SendTests
         Assert.Null(Received("ws002", m.gsDistGuid, 3))
     End Sub
 
+    ''' <summary>A multicast send whose source port is taken is told as an error, and the send ends as a cancelled one does.</summary>
+    <Fact>
+    Public Sub MulticastSendWithItsSourcePortTakenIsToldAndEnds()
+        Prepare("J16 Port taken", "Multicast", Nothing, {"Sales Team", "Group", SalesTeam})
+        Dim before As Integer = Program.Messages.Count
+        Using taken As New Net.Sockets.UdpClient() With {.ExclusiveAddressUse = True}
+            taken.Client.Bind(New Net.IPEndPoint(Net.IPAddress.Any, m.giUDPSourcePort))
+            Program.Answer(DialogResult.Yes)
+            Program.Answer(DialogResult.No)
+            Program.CallMain("butSendSEND_Click", m, EventArgs.Empty)
+            Assert.True(SendEnded())
+        End Using
+        Assert.Contains("An error occured while Sending the Message", Said(before))
+        Assert.Equal(before + 2, Program.Messages.Count)
+        Assert.Null(Received("ws002", m.gsDistGuid, 3))
+    End Sub
+
     <Fact>
     Public Sub UnicastSendDeliversToEachComputerAndSummarisesPassedAndFailed()
         Prepare("J17 Unicast", "Unicast", Nothing, {"Sales Team", "Group", SalesTeam}, {"WS004", "Computer", "Computer Account"})
