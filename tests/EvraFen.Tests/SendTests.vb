@@ -42,9 +42,12 @@ Public Class SendTests
         Program.CallMain("alertTab_MouseDown", m.alertTab, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
     End Sub
 
-    ''' <summary>Clicks Send Message and answers Yes to its question.</summary>
-    Private Sub Send()
+    ''' <summary>Clicks Send Message and answers Yes to its question, then the dialogs after it as given.</summary>
+    Private Sub Send(ParamArray laterAnswers() As DialogResult)
         Program.Answer(DialogResult.Yes)
+        For Each answer As DialogResult In laterAnswers
+            Program.Answer(answer)
+        Next
         Program.CallMain("butSendSEND_Click", m, EventArgs.Empty)
     End Sub
 
@@ -123,9 +126,7 @@ Public Class SendTests
         Dim before As Integer = Program.Messages.Count
         Using taken As New Net.Sockets.UdpClient() With {.ExclusiveAddressUse = True}
             taken.Client.Bind(New Net.IPEndPoint(Net.IPAddress.Any, m.giUDPSourcePort))
-            Program.Answer(DialogResult.Yes)
-            Program.Answer(DialogResult.No)
-            Program.CallMain("butSendSEND_Click", m, EventArgs.Empty)
+            Send(DialogResult.No)
             Assert.True(SendEnded())
         End Using
         Assert.Contains("An error occured while Sending the Message", Said(before))
