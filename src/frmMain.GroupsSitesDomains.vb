@@ -4,9 +4,6 @@ Imports System.Management
 Imports System.DirectoryServices
 Imports System.Drawing.Icon
 Imports EvraFen.ActiveDirectory
-Imports EvraFen.Utilities
-Imports EvraFen.EventHandler
-Imports EvraFen.Sending
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 

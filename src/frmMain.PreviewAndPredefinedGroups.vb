@@ -1,9 +1,7 @@
 Option Explicit On
 Imports System
-Imports System.ServiceProcess
 Imports System.ComponentModel.Design
 Imports System.Reflection.Assembly
-Imports System.Reflection.ProcessModule
 Imports System.Resources
 Imports System.IO
 Imports Microsoft.VisualBasic
