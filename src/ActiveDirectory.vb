@@ -89,12 +89,12 @@ Public Class ActiveDirectory
                 If Me.rSearchResult.GetDirectoryEntry.Properties("siteObjectBL").Value.GetType.ToString = "System.String" Then
                     sSubnet = CStr(Me.rSearchResult.GetDirectoryEntry.Properties("siteObjectBL").Value)
                     arrSubnet = Split(sSubnet, ",")
-                    Me.arrListSubnets.Add(arrSubnet(0).Substring(3).ToString)
+                    Me.arrListSubnets.Add(arrSubnet(0).Substring(3))
                 Else
                     For Each o In DirectCast(Me.rSearchResult.GetDirectoryEntry.Properties("siteObjectBL").Value, IEnumerable)
                         sSubnet = CStr(o)
                         arrSubnet = Split(sSubnet, ",")
-                        Me.arrListSubnets.Add(arrSubnet(0).Substring(3).ToString)
+                        Me.arrListSubnets.Add(arrSubnet(0).Substring(3))
                     Next
                 End If
             End If
@@ -159,19 +159,19 @@ Public Class ActiveDirectory
             'Text the Special Groups
             Dim arrGroup() As String
             arrGroup = Split(sDN.ToString, ",")
-            If arrGroup(0).Substring(3).ToString = "Domain Users" Then
+            If arrGroup(0).Substring(3) = "Domain Users" Then
                 SpecialGroupQuery("513", sCategory.ToString)
                 Exit Sub
             End If
-            If arrGroup(0).Substring(3).ToString = "Domain Computers" Then
+            If arrGroup(0).Substring(3) = "Domain Computers" Then
                 SpecialGroupQuery("515", sCategory.ToString)
                 Exit Sub
             End If
-            If arrGroup(0).Substring(3).ToString = "Domain Controllers" Then
+            If arrGroup(0).Substring(3) = "Domain Controllers" Then
                 SpecialGroupQuery("516", sCategory.ToString)
                 Exit Sub
             End If
-            If arrGroup(0).Substring(3).ToString = "Domain Guests" Then
+            If arrGroup(0).Substring(3) = "Domain Guests" Then
                 SpecialGroupQuery("514", sCategory.ToString)
                 Exit Sub
             End If
@@ -187,7 +187,7 @@ Public Class ActiveDirectory
                     If deMember.Properties("objectCategory").Value.ToString.ToLower.Contains(sCategory) Then
                         sMember = deMember.Properties("distinguishedName").Value.ToString
                         arrCN = Split(sMember, ",")
-                        Me.arrListResults.Add(arrCN(0).Substring(3).ToString)
+                        Me.arrListResults.Add(arrCN(0).Substring(3))
                     End If
                 Next
                 'Sort the final results
@@ -230,7 +230,7 @@ Public Class ActiveDirectory
                         Try
 
                             'Add the User to the List DAL
-                            Me.arrListResults.Add(rsResultSet.Item(i).GetDirectoryEntry.Name.Substring(3).ToString)
+                            Me.arrListResults.Add(rsResultSet.Item(i).GetDirectoryEntry.Name.Substring(3))
                         Catch ex As Exception
                             frmMain.WriteToDebugLog("Error Processing " & sCategory.ToString & ": [" & i.ToString & "]" & " Error " & ex.Message.ToString)
                         End Try

@@ -310,8 +310,8 @@ Partial Public Class frmMain
 
         ' Node names carry an 11-character "[COMPUTERS]" or 7-character "[USERS]" prefix followed
         ' by the container DN. The prefix is removed to get the DN used for the one-level query.
-        If e.Node.Name.ToString.Substring(0, 11).ToString = "[COMPUTERS]" Then
-            Dim nodeComputers As String = e.Node.Name.ToString.Substring(11, (e.Node.Name.ToString.Length - 11)).ToString ' Remove the "[COMPUTERS]" prefix
+        If e.Node.Name.ToString.Substring(0, 11) = "[COMPUTERS]" Then
+            Dim nodeComputers As String = e.Node.Name.ToString.Substring(11, (e.Node.Name.ToString.Length - 11)) ' Remove the "[COMPUTERS]" prefix
             Dim oOUquery As New ActiveDirectory.OrganizationalUnitQuery(nodeComputers.ToString, "Computer", "ONELEVEL")
             Dim computer As String
             TreeViewOUs.BeginUpdate()
@@ -335,8 +335,8 @@ Partial Public Class frmMain
             e.Node.Tag = "ENDPOINT - Expanded"
         End If
 
-        If e.Node.Name.ToString.Substring(0, 7).ToString = "[USERS]" Then
-            Dim nodeComputers As String = e.Node.Name.ToString.Substring(7, (e.Node.Name.ToString.Length - 7)).ToString ' Remove the "[USERS]" prefix
+        If e.Node.Name.ToString.Substring(0, 7) = "[USERS]" Then
+            Dim nodeComputers As String = e.Node.Name.ToString.Substring(7, (e.Node.Name.ToString.Length - 7)) ' Remove the "[USERS]" prefix
             Dim oOUquery As New ActiveDirectory.OrganizationalUnitQuery(nodeComputers.ToString, "User", "ONELEVEL")
             Dim user As String
             Dim arrStrings As String()
@@ -566,7 +566,7 @@ Partial Public Class frmMain
             ' We get a distinguished name in the form ie:OU=TEST OU,OU=SALES,OU=DEPARTMENTS,DC=EXAMPLE,DC=LOCAL
             ' FIRST replace any commas that are 'encoded', that is 'escaped' with the \ character, otherwise they will disrupt
             ' the organization of the tree nodes once split from commas.
-            sDN = sDN.Replace("\,", "\QQQ/").ToString
+            sDN = sDN.Replace("\,", "\QQQ/")
             ' Escaped commas are swapped for a placeholder before splitting so that a name such as
             ' "OU=Smith\, J" stays one part instead of breaking into two tree levels. For OU=TEST
             ' OU,OU=SALES,DC=EXAMPLE,DC=LOCAL the loop runs from the last part back: both DC parts
@@ -583,14 +583,14 @@ Partial Public Class frmMain
                 ' The DC parts form the parent key of the first OU or CN level. That key must
                 ' equal the root node key built in butOUrefresh_Click, or Add2TreeViewOU will not
                 ' find the parent.
-                If arrStr(intUbound).Substring(0, 3).ToString = "DC=" Then
+                If arrStr(intUbound).Substring(0, 3) = "DC=" Then
                     ' Format the sBefore to be equal the whole DN excluding the first CN|OU=.* part when we reach the DC boundary because
                     ' the domain container is already present in the treeviewOUUsers (how can you create a computer or user account if the domain itself doesn't exist)
                     sAfter = arrStr(intUbound).ToString & "," & sAfter
                     'Now if we are not at the top of the tree add another node
-                    If (arrStr(intUbound - 1).Substring(0, 3).ToString <> "DC=") Then
+                    If (arrStr(intUbound - 1).Substring(0, 3) <> "DC=") Then
                         'Remove the last "," so the OUs are handled properly
-                        sAfter = sAfter.Substring(0, sAfter.Length - 1).ToString
+                        sAfter = sAfter.Substring(0, sAfter.Length - 1)
                         sBefore = sAfter
                     End If
                 Else
@@ -610,8 +610,8 @@ Partial Public Class frmMain
             ' The key keeps the full DN, and the displayed text drops the three-character prefix.
             ' Image 1 marks OUs and image 2 marks CN containers. Parts with any other prefix are
             ' ignored.
-            If (sNewOU.Substring(0, 3).ToString = "OU=") Then
-                sNewOU = sNewOU.Substring(3).ToString
+            If (sNewOU.Substring(0, 3) = "OU=") Then
+                sNewOU = sNewOU.Substring(3)
                 ' Many DNs share ancestors, so a node is added only if its key is not already in
                 ' the tree.
                 If DoesNodeExistInTree(TreeViewOUs, "OU=" & sNewOU & "," & sParentOU) = False Then
@@ -620,8 +620,8 @@ Partial Public Class frmMain
                     Dim arrNode As TreeNode() = TreeViewOUs.Nodes.Find(sParentOU, True)
                     arrNode(0).Nodes.Add(("OU=" & sNewOU & "," & sParentOU), sNewOU.ToString, 1, 1)
                 End If
-            ElseIf sNewOU.Substring(0, 3).ToString = "CN=" Then
-                sNewOU = sNewOU.Substring(3).ToString
+            ElseIf sNewOU.Substring(0, 3) = "CN=" Then
+                sNewOU = sNewOU.Substring(3)
                 If DoesNodeExistInTree(TreeViewOUs, "CN=" & sNewOU & "," & sParentOU) = False Then
                     Dim arrNode As TreeNode() = TreeViewOUs.Nodes.Find(sParentOU, True)
                     arrNode(0).Nodes.Add(("CN=" & sNewOU & "," & sParentOU), sNewOU.ToString, 2, 2)

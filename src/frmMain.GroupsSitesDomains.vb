@@ -74,9 +74,9 @@ Partial Public Class frmMain
                         WriteToDebugLog(srcResult.Item(iGroupCounter).GetDirectoryEntry.Path.ToString) 'List Path
                         ' DirectoryEntry.Name is the relative name with its prefix, such as
                         ' "CN=Sales". Substring(3) leaves "Sales".
-                        WriteToDebugLog("Name: " & srcResult.Item(iGroupCounter).GetDirectoryEntry.Name.Substring(3).ToString) 'List Name
+                        WriteToDebugLog("Name: " & srcResult.Item(iGroupCounter).GetDirectoryEntry.Name.Substring(3)) 'List Name
                         WriteToDebugLog("distinguishedName: " & srcResult.Item(iGroupCounter).GetDirectoryEntry.Properties("distinguishedName").Value.ToString) 'List the distinguishedName
-                        lvGroupItem = lstViewADUser.Items.Add(srcResult.Item(iGroupCounter).GetDirectoryEntry.Name.Substring(3).ToString, 0) 'Add Group Name to List and Set Icon
+                        lvGroupItem = lstViewADUser.Items.Add(srcResult.Item(iGroupCounter).GetDirectoryEntry.Name.Substring(3), 0) 'Add Group Name to List and Set Icon
                         ' Under late binding, a missing Description (Value is Nothing)
                         ' compares equal to "". This branch therefore covers both absent and
                         ' empty values and never calls ToString on Nothing.
@@ -142,7 +142,7 @@ Partial Public Class frmMain
         ' Empty text means list every group, after confirmation. Answering No leaves the list
         ' empty, because it was already cleared.
         If txtADUserSearch.Text = "" Then
-            Dim sMsgReturn As New MsgBoxResult 'Create MsgBoxResult Variable
+            Dim sMsgReturn As MsgBoxResult 'Create MsgBoxResult Variable
             sMsgReturn = MsgBox("You have chosen to show all Groups from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "EvraFen - Information") 'Get user input
             If sMsgReturn = MsgBoxResult.Yes Then 'If Yes Returned, GoTo LoadGroups Function
                 LoadDomainGroups(gsCurrentDomain, "objectCategory=Group")
@@ -211,7 +211,7 @@ Partial Public Class frmMain
 
         ' GetItemAt returns Nothing when the pointer is over empty space, which hides the menu
         ' items and disables Show Members.
-        Dim lstItem As ListViewItem = CType(lstViewADUser.GetItemAt(e.X, e.Y), ListViewItem) 'Set as ListItem
+        Dim lstItem As ListViewItem = lstViewADUser.GetItemAt(e.X, e.Y) 'Set as ListItem
 
         If lstItem Is Nothing Then 'Check if the mouse is pointing at something..
             AddADContextMenu.Visible = False 'Not pointing at anything
@@ -327,7 +327,7 @@ Partial Public Class frmMain
     Private Sub lstViewSite_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) _
         Handles lstViewSite.MouseDown
 
-        Dim lstItem As ListViewItem = CType(lstViewSite.GetItemAt(e.X, e.Y), ListViewItem) 'Set as ListItem
+        Dim lstItem As ListViewItem = lstViewSite.GetItemAt(e.X, e.Y) 'Set as ListItem
 
         If lstItem Is Nothing Then 'Check if the mouse is pointing at something..
             AddADContextMenu.Visible = False 'Not pointing at anything
@@ -354,7 +354,7 @@ Partial Public Class frmMain
         lstViewSite.Items.Clear() 'Clear List
 
         If txtSiteSearch.Text = "" Then
-            Dim sMsgReturn As New MsgBoxResult 'Create MsgBoxResult Variable
+            Dim sMsgReturn As MsgBoxResult 'Create MsgBoxResult Variable
             sMsgReturn = MsgBox("You have chosen to show all sites from Active Directory.  This can take some time to process for large networks." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "EvraFen - Information") 'Get user input
             If sMsgReturn = MsgBoxResult.Yes Then 'If Yes Returned, GoTo LoadSites Function
                 LoadSites("objectCategory=site") 'Call LoadSites Function
@@ -409,7 +409,7 @@ Partial Public Class frmMain
             If iSiteCount > 0 Then 'Start processing sites
                 For iListCounter = 0 To (iSiteCount - 1) Step 1
 
-                    lstViewSite.Items.Add(srcResultsSite.Item(iListCounter).GetDirectoryEntry.Name.Substring(3).ToString, 1) 'Add Site Name, Substring to remove Cn=
+                    lstViewSite.Items.Add(srcResultsSite.Item(iListCounter).GetDirectoryEntry.Name.Substring(3), 1) 'Add Site Name, Substring to remove Cn=
                     If srcResultsSite.Item(iListCounter).GetDirectoryEntry.Properties("Description").Value = "" Then  'Test for descriptionot present
                         lstViewSite.Items(iListCounter).SubItems.Add("") 'Create blank listview Description
                     Else 'If something exists, add to ListView
@@ -421,7 +421,7 @@ Partial Public Class frmMain
                     ' list lands in SubItems(2), which butSiteAdd_Click reads. The name is
                     ' rebuilt with "cn=" because ListSubnetsInSite strips three characters off
                     ' again and uses the rest as the relative name in the site path.
-                    ListSubnetsInSite("cn=" & srcResultsSite.Item(iListCounter).GetDirectoryEntry.Name.Substring(3).ToString, iListCounter) 'Sub to list Subnets in a site
+                    ListSubnetsInSite("cn=" & srcResultsSite.Item(iListCounter).GetDirectoryEntry.Name.Substring(3), iListCounter) 'Sub to list Subnets in a site
                     ToolStripProgressBar.Value += 1 'Increment Progress Bar
                 Next
 
@@ -603,7 +603,7 @@ Partial Public Class frmMain
     Private Sub lstViewDomain_MouseDown(ByVal sender As System.Object,
                                         ByVal e As System.Windows.Forms.MouseEventArgs) Handles lstViewDomain.MouseDown
 
-        Dim lstItem As ListViewItem = CType(lstViewDomain.GetItemAt(e.X, e.Y), ListViewItem) 'Set as ListItem
+        Dim lstItem As ListViewItem = lstViewDomain.GetItemAt(e.X, e.Y) 'Set as ListItem
 
         If lstItem Is Nothing Then 'Check if the mouse is pointing at something..
             AddADContextMenu.Visible = False 'Not pointing at anything
@@ -680,7 +680,7 @@ Partial Public Class frmMain
 
                 For iLoop = 0 To (iDomainCount - 1) Step 1
                     ' Strips the three-character "CN=" prefix from the cross-reference name.
-                    lstViewDomain.Items.Add(srcResults.Item(iLoop).GetDirectoryEntry.Name.Substring(3).ToString, 2) 'Add # Domain Name , Substring to remove Cn=
+                    lstViewDomain.Items.Add(srcResults.Item(iLoop).GetDirectoryEntry.Name.Substring(3), 2) 'Add # Domain Name , Substring to remove Cn=
                     sDNSroot = srcResults.Item(iLoop).GetDirectoryEntry.Properties("dnsRoot").Value.ToString
                     lstViewDomain.Items(iLoop).SubItems.Add(sDNSroot) 'Add Domain DNS Root
                     ToolStripProgressBar.Value += 1 'Increment Progress Bar

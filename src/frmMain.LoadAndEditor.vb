@@ -39,7 +39,7 @@ Partial Public Class frmMain
                 'This is a file object therefore we can use this file...
                 'Check if a 3rd field exists containing the /SEND tag to force a SEND operation from the Command Line...
                 If a.Length > 2 Then
-                    If a(2).ToUpper.ToString = SEND_FLAG Then
+                    If a(2).ToUpper = SEND_FLAG Then
                         gbAutoSendMessage = True
                     End If
                 End If
@@ -97,7 +97,7 @@ Partial Public Class frmMain
         RunADSecurityChecks()
 
         'CHECK THE SETTING for THE DEFAULT MESSAGE DELIVERY OPERATING MODE and SET IT ALL UP ON THE FORM...
-        ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper.ToString)
+        ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper)
 
         ' BuildDisplayLogonSummary runs in both branches. Only the enabled state of the login
         ' controls depends on the checkbox.

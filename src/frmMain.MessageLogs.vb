@@ -86,7 +86,7 @@ Partial Public Class frmMain
                 ' The log's delivery mode replaces the saved setting, so it also applies to later
                 ' messages. Files lacking the mode load as "Unicast".
                 My.Settings.MessageDelivery = myLog.MessageDeliveryMode
-                ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper.ToString)
+                ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper)
 
                 'Re-create Targets List for Resending...
                 lstViewTargets.BeginUpdate()
@@ -293,7 +293,7 @@ Partial Public Class frmMain
         If Not MsgLogs Is Nothing Then
             For Each MsgLog In MsgLogs
                 Call AddLogToListView(TheListView, _
-                                       CType(MsgLog.DateSent, String) & " " & CType(MsgLog.TimeSent, String), _
+                                       MsgLog.DateSent & " " & MsgLog.TimeSent, _
                                        MsgLog.Title.ToString, _
                                        MsgLog.ID.ToString, _
                                        MsgLog.SendingComputer.ToString, _

@@ -436,9 +436,9 @@ Partial Public Class frmMain
                                 WriteToDebugLog(OUItems(iRowNumber).GetDirectoryEntry.Path.ToString)
                                 ' Name is the relative name, such as "CN=PC01". Substring(3) drops
                                 ' "CN=" and leaves "PC01".
-                                WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString)
+                                WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3))
                                 'Add Computer Name
-                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString, 4) 'picComputer
+                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3), 4) 'picComputer
                                 'Add Description
                                 If OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
                                     ' An unset Description is Nothing, and VB's = treats Nothing
@@ -473,9 +473,9 @@ Partial Public Class frmMain
                             Try
                                 WriteToDebugLog("[" & iRowNumber.ToString & "]")
                                 WriteToDebugLog(OUItems(iRowNumber).GetDirectoryEntry.Path.ToString)
-                                WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString)
+                                WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3))
                                 'Add Username
-                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3).ToString, 5) 'picUser
+                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3), 5) 'picUser
                                 'Add Description
                                 If OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
                                     lvRow.SubItems.Add("")

@@ -163,7 +163,7 @@ Partial Public Class frmMain
                                 ' "G.xml" gives "G". The path stored below is rebuilt as folder +
                                 ' G + ".xml", which relies on the folder path ending in a
                                 ' backslash.
-                                sGroupGUID = FileList(i).Name.Substring(0, FileList(i).Name.Length - 4).ToString
+                                sGroupGUID = FileList(i).Name.Substring(0, FileList(i).Name.Length - 4)
 
                                 'Count the node elements so that the target arrays for the PREDEFINED GROUP class can be created
                                 For Each TargetNode As XmlNode In TheGroupFile.SelectNodes("//Target")

@@ -313,13 +313,11 @@ Partial Public Class frmMain
 
 
     Private Sub butPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butPreview.Click
-        Dim myLog As MessageLog = Nothing
-        Call PreviewMessage(myLog)
+        Call PreviewMessage(Nothing)
     End Sub
 
     Private Sub butSendPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSendPreview.Click
-        Dim myLog As MessageLog = Nothing
-        Call PreviewMessage(myLog)
+        Call PreviewMessage(Nothing)
     End Sub
 
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click

@@ -362,7 +362,7 @@ Partial Public Class frmMain
             ' need both a name and a username. Any other type adds nothing.
             If frmAddUserComputer.cmbType.Text = "Computer" Then
                 If frmAddUserComputer.txtName.Text.ToString() <> "" Then
-                    Call PopulateTargetList(frmAddUserComputer.txtName.Text.ToUpper().ToString(), "Computer", gsCurrentDomain.ToString(), "Computer Account", lstViewTargets, True)
+                    Call PopulateTargetList(frmAddUserComputer.txtName.Text.ToUpper(), "Computer", gsCurrentDomain.ToString(), "Computer Account", lstViewTargets, True)
                 Else
                     GeneralError("No Computer Name was entered.", "Please enter the HOSTNAME of the computer you are trying to target.")
                 End If
@@ -669,7 +669,7 @@ Partial Public Class frmMain
                 ' becomes "Timeout retry". The name and result columns are written unchanged, and
                 ' no header line is written.
                 sLine = item.Text.ToString() & "," & item.SubItems.Item(1).Text.ToString() & "," & Replace(item.SubItems.Item(2).Text.ToString(), ",", "") & vbCrLf
-                System.IO.File.AppendAllText(System.IO.Path.Combine(sPath, sPath), sLine.ToString())
+                System.IO.File.AppendAllText(sPath, sLine.ToString())
             Next
 
             MessageBox.Show("CSV File Successfully Created", "EvraFen - Information", MessageBoxButtons.OK, MessageBoxIcon.Information)

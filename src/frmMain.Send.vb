@@ -130,8 +130,8 @@ Partial Public Class frmMain
             For Each itm As ListViewItem In ListViewSendTargets.Items
                 Select Case itm.SubItems(1).Text
                     Case "Computer"
-                        If arrUnicastTargetList.Contains(itm.Text.ToUpper.ToString) = False Then
-                            arrUnicastTargetList.Add(itm.Text.ToUpper.ToString)
+                        If arrUnicastTargetList.Contains(itm.Text.ToUpper) = False Then
+                            arrUnicastTargetList.Add(itm.Text.ToUpper)
                         End If
                     Case "Group"
                         Dim groupMembers As New ActiveDirectory.ObjectQuery(itm.SubItems(3).Text.ToString, "computer")
@@ -139,8 +139,8 @@ Partial Public Class frmMain
                             ' Names from directory queries are upper-cased before the duplicate
                             ' check, so the same computer reached through two groups is added
                             ' once.
-                            If arrUnicastTargetList.Contains(Computer.ToUpper.ToString) = False Then
-                                arrUnicastTargetList.Add(Computer.ToUpper.ToString)
+                            If arrUnicastTargetList.Contains(Computer.ToUpper) = False Then
+                                arrUnicastTargetList.Add(Computer.ToUpper)
                             End If
                         Next
                     Case "Domain"
@@ -148,8 +148,8 @@ Partial Public Class frmMain
                         ' entries use "ONELEVEL" on the text after the prefix.
                         Dim members As New ActiveDirectory.OrganizationalUnitQuery(itm.SubItems(2).Text.ToString, "Computer", "ALL")
                         For Each Computer As String In members.arrListResults
-                            If arrUnicastTargetList.Contains(Computer.ToUpper.ToString) = False Then
-                                arrUnicastTargetList.Add(Computer.ToUpper.ToString)
+                            If arrUnicastTargetList.Contains(Computer.ToUpper) = False Then
+                                arrUnicastTargetList.Add(Computer.ToUpper)
                             End If
                         Next
                     Case "Organizational Unit"
@@ -157,12 +157,12 @@ Partial Public Class frmMain
                         ' (11 characters) are expanded. Any other entry adds nothing. A detail
                         ' shorter than 11 characters makes Substring throw, and the Catch then
                         ' returns Nothing.
-                        If itm.SubItems(3).Text.Substring(0, 11).ToString = "Computers: " Then 'Displaying A Container
-                            Dim domainOU As String = itm.SubItems(3).Text.Substring(11, itm.SubItems(3).Text.Length - 11).ToString
+                        If itm.SubItems(3).Text.Substring(0, 11) = "Computers: " Then 'Displaying A Container
+                            Dim domainOU As String = itm.SubItems(3).Text.Substring(11, itm.SubItems(3).Text.Length - 11)
                             Dim members As New ActiveDirectory.OrganizationalUnitQuery(domainOU.ToString, "Computer", "ONELEVEL")
                             For Each Computer As String In members.arrListResults
-                                If arrUnicastTargetList.Contains(Computer.ToUpper.ToString) = False Then
-                                    arrUnicastTargetList.Add(Computer.ToUpper.ToString)
+                                If arrUnicastTargetList.Contains(Computer.ToUpper) = False Then
+                                    arrUnicastTargetList.Add(Computer.ToUpper)
                                 End If
                             Next
                         End If
@@ -490,8 +490,7 @@ Partial Public Class frmMain
 
     'This subroutine is dedicated to helping developers when seeking to serialize the object
     Public Function DisplayDistributionFileDebug() As String
-        Dim sFile As String = System.IO.File.ReadAllText(Application.UserAppDataPath & "\Package.xml")
-        Return sFile
+        Return System.IO.File.ReadAllText(Application.UserAppDataPath & "\Package.xml")
     End Function
 
 
@@ -502,7 +501,7 @@ Partial Public Class frmMain
         Dim fs As New FileStream(Application.UserAppDataPath & "\Package.xml", FileMode.Open)
 
         'Setup message segments
-        Dim numberOfSegments As Integer = CInt(CInt(fs.Length) / segmentSize)
+        Dim numberOfSegments As Integer = CInt(fs.Length / segmentSize)
         ' The segment count is the rounded quotient plus one, because CInt rounds to the nearest
         ' whole number rather than up. For example, 25000 bytes / 10240 = 2.44, which rounds to 2,
         ' plus 1 gives 3 segments of 10240, 10240 and 4520 bytes. If the count exceeds what the
@@ -553,10 +552,8 @@ Partial Public Class frmMain
         ' package.
         Dim md5Obj As New System.Security.Cryptography.MD5CryptoServiceProvider()
         Dim bytesToHash() As Byte
-        Dim strFilePath As String
 
-        strFilePath = strPath
-        Dim inStream As Stream = New FileStream(strFilePath, FileMode.Open, FileAccess.Read)
+        Dim inStream As Stream = New FileStream(strPath, FileMode.Open, FileAccess.Read)
         bytesToHash = md5Obj.ComputeHash(inStream)
 
 
@@ -568,8 +565,7 @@ Partial Public Class frmMain
 
     Private Function ByteArrayToStringObjectGUID(ByVal bArray() As Byte) As String
         ' BitConverter writes upper-case pairs joined by dashes, for example "0A-1B".
-        Dim totalValue As String = BitConverter.ToString(bArray)
-        Return totalValue.ToString
+        Return BitConverter.ToString(bArray)
     End Function
 
     'Original function (used for the MD5 Hash compare)

@@ -251,7 +251,7 @@ Partial Public Class frmMain
                     Call LoadMessageFile(ListOfArgs(1))
                     If NumberOfArgs > 2 Then
                         ' The upper-casing makes "/send" and "/Send" match as well.
-                        If ListOfArgs(2).ToUpper.ToString = "/SEND" Then
+                        If ListOfArgs(2).ToUpper = "/SEND" Then
                             gbAutoSendMessage = True
                         End If
                     End If
@@ -365,7 +365,7 @@ Partial Public Class frmMain
                 ' Loading a file overwrites the user's delivery mode setting with the file's
                 ' value, not just the form state.
                 My.Settings.MessageDelivery = (alertXMLdocument.SelectSingleNode("EvraFenAlert/options/MessageDeliveryMode/text()").Value)
-                ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper.ToString)
+                ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper)
             Catch ex As Exception
                 GeneralError("An error occured while looking for MessageDeliveryMode value - Maybe this *.ALT file was generated with an older version of EvraFen before v1.6.0.0", "Try re-creating the Message File from scratch, the default value for Message Delivery Mode will be used this time..")
             End Try

@@ -256,7 +256,7 @@ Partial Public Class frmMain
                 ' Name and type are compared case-insensitively, but domain and detail must match
                 ' exactly, case included. An entry only counts as a duplicate when all four
                 ' columns agree.
-                If sName.ToLower.ToString = lstItem.Text.ToLower.ToString AndAlso sType.ToLower.ToString = lstItem.SubItems.Item(1).Text.ToLower.ToString Then
+                If sName.ToLower = lstItem.Text.ToLower AndAlso sType.ToLower = lstItem.SubItems.Item(1).Text.ToLower Then
                     If lstItem.SubItems.Item(2).Text = sDomain Then
                         If lstItem.SubItems.Item(3).Text = sDetail Then
                             ' The duplicate is still reported through the return value when no

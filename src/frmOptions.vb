@@ -29,7 +29,7 @@ Public Class frmOptions
                 frmMain.ListViewSendTargets.Items.Clear()
             End If
             My.Settings.MessageDelivery = cmbBoxDelivery.Text.ToString
-            frmMain.ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper.ToString)
+            frmMain.ChangeMessageDeliveryMode(My.Settings.MessageDelivery.ToUpper)
         End If
 
         ' Set the Predefined Group Files path
