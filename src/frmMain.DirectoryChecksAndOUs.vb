@@ -336,13 +336,13 @@ Partial Public Class frmMain
         End If
 
         If e.Node.Name.ToString.Substring(0, 7) = "[USERS]" Then
-            Dim nodeComputers As String = e.Node.Name.ToString.Substring(7, (e.Node.Name.ToString.Length - 7)) ' Remove the "[USERS]" prefix
-            Dim oOUquery As New ActiveDirectory.OrganizationalUnitQuery(nodeComputers.ToString, "User", "ONELEVEL")
+            Dim nodeUsers As String = e.Node.Name.ToString.Substring(7, (e.Node.Name.ToString.Length - 7)) ' Remove the "[USERS]" prefix
+            Dim oOUquery As New ActiveDirectory.OrganizationalUnitQuery(nodeUsers.ToString, "User", "ONELEVEL")
             Dim user As String
             Dim arrStrings As String()
             TreeViewOUs.BeginUpdate()
             ' Remove the dummy node, let it be overwritten
-            Dim arrNodeHolder As TreeNode() = TreeViewOUs.Nodes.Find("USERHOLDERTOEXPAND" & nodeComputers.ToString, True)
+            Dim arrNodeHolder As TreeNode() = TreeViewOUs.Nodes.Find("USERHOLDERTOEXPAND" & nodeUsers.ToString, True)
             If arrNodeHolder.Length = 1 Then
                 arrNodeHolder(0).Remove()
             End If

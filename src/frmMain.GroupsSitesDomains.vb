@@ -142,9 +142,9 @@ Partial Public Class frmMain
         ' Empty text means list every group, after confirmation. Answering No leaves the list
         ' empty, because it was already cleared.
         If txtADUserSearch.Text = "" Then
-            Dim sMsgReturn As MsgBoxResult 'Create MsgBoxResult Variable
-            sMsgReturn = MsgBox("You have chosen to show all Groups from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "EvraFen - Information") 'Get user input
-            If sMsgReturn = MsgBoxResult.Yes Then 'If Yes Returned, GoTo LoadGroups Function
+            Dim msgReturn As MsgBoxResult 'Create MsgBoxResult Variable
+            msgReturn = MsgBox("You have chosen to show all Groups from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "EvraFen - Information") 'Get user input
+            If msgReturn = MsgBoxResult.Yes Then 'If Yes Returned, GoTo LoadGroups Function
                 LoadDomainGroups(gsCurrentDomain, "objectCategory=Group")
             End If
         Else
@@ -354,9 +354,9 @@ Partial Public Class frmMain
         lstViewSite.Items.Clear() 'Clear List
 
         If txtSiteSearch.Text = "" Then
-            Dim sMsgReturn As MsgBoxResult 'Create MsgBoxResult Variable
-            sMsgReturn = MsgBox("You have chosen to show all sites from Active Directory.  This can take some time to process for large networks." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "EvraFen - Information") 'Get user input
-            If sMsgReturn = MsgBoxResult.Yes Then 'If Yes Returned, GoTo LoadSites Function
+            Dim msgReturn As MsgBoxResult 'Create MsgBoxResult Variable
+            msgReturn = MsgBox("You have chosen to show all sites from Active Directory.  This can take some time to process for large networks." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "EvraFen - Information") 'Get user input
+            If msgReturn = MsgBoxResult.Yes Then 'If Yes Returned, GoTo LoadSites Function
                 LoadSites("objectCategory=site") 'Call LoadSites Function
             End If
         Else

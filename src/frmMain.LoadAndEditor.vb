@@ -32,14 +32,14 @@ Partial Public Class frmMain
         ' Element 0 is the program path. The file is expected in element 1 and the optional /SEND
         ' flag in element 2. The flag only counts when the file exists, and it matches in any
         ' case.
-        Dim a() As String = Environment.GetCommandLineArgs()
-        If a.Length > 1 Then
+        Dim sArgs() As String = Environment.GetCommandLineArgs()
+        If sArgs.Length > 1 Then
             'First check that this is an existing file...
-            If IO.File.Exists(a(1)) Then
+            If IO.File.Exists(sArgs(1)) Then
                 'This is a file object therefore we can use this file...
                 'Check if a 3rd field exists containing the /SEND tag to force a SEND operation from the Command Line...
-                If a.Length > 2 Then
-                    If a(2).ToUpper = SEND_FLAG Then
+                If sArgs.Length > 2 Then
+                    If sArgs(2).ToUpper = SEND_FLAG Then
                         gbAutoSendMessage = True
                     End If
                 End If
@@ -135,18 +135,17 @@ Partial Public Class frmMain
 
     Private Sub ToggleStyle(ByVal style As FontStyle)
 
-        ' Get start and end position of selection
+        ' Get start position and length of selection
         Dim nStart As Integer = rtbAlert.SelectionStart
-        ' nEnd holds the selection length, not an end position, so it counts the characters to
-        ' visit; an empty selection skips the loop.
-        Dim nEnd As Integer = rtbAlert.SelectionLength
+        ' The length counts the characters to visit; an empty selection skips the loop.
+        Dim nLength As Integer = rtbAlert.SelectionLength
         Try
             ' Toggle specified font style for each char in selection
             Dim i As Integer = 0
             ' Each character is restyled on its own because SelectionFont is Nothing when the
             ' selection mixes fonts. Xor flips the bit per character, so a half-bold selection
             ' stays mixed with the bold and plain parts swapped.
-            Do Until i = nEnd
+            Do Until i = nLength
                 ' A one-character selection is set first; setting SelectionStart afterwards keeps
                 ' that length.
                 rtbAlert.SelectionLength = 1
@@ -156,10 +155,10 @@ Partial Public Class frmMain
                 i += 1
             Loop
 
-            ' Restore start and end positions of selection
+            ' Restore start position and length of selection
             rtbAlert.SelectionStart = nStart
             ' Restores the user's original selection so the toggle does not visibly move it.
-            rtbAlert.SelectionLength = nEnd
+            rtbAlert.SelectionLength = nLength
         Catch ex As Exception
 
         End Try

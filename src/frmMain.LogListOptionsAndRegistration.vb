@@ -27,15 +27,15 @@ Partial Public Class frmMain
             Dim lMaxNumber As Integer
             Dim lMinNumber As Integer
             Dim i As Integer
-            Dim xX_Dates() As DateTime
+            Dim fileDates() As DateTime
 
             Dim dateCounter As Integer
             Dim fileCounter As Integer
             Dim counter As Integer
             Dim sID As String
             Dim sSyntax As String
-            Dim sDate As String
             Dim sTime As String
+            Dim sDate As String
             Dim sSendingComputer As String
             Dim sRTFargs As String
             Dim sStyleargs As String
@@ -43,10 +43,10 @@ Partial Public Class frmMain
             Dim sTitleArgs As String
             Dim bMsgSoundCheck As Boolean
             Dim bMsgTopOfScreen As Boolean
-            Dim bMsgLockinVisible As Boolean
+            Dim bMsgOverride As Boolean
             Dim bMsgLoginDisplay As Boolean
             Dim dMsgExpireDate As DateTime
-            Dim bMsgExpires As Boolean
+            Dim bMsgDisplayForLoggedOnUsers As Boolean
             Dim bDisplayAtEveryLogon As Boolean
             Dim sMsgDeliveryMode As String
             Dim sSendingUser As String
@@ -60,14 +60,14 @@ Partial Public Class frmMain
                 If IsFolderAccessible(gsMessageLogFilePath) = True Then
                     ThisDir = New System.IO.DirectoryInfo(gsMessageLogFilePath)
                     Files = ThisDir.GetFiles("*.xml")
-                    ReDim xX_Dates(Files.GetUpperBound(0))
+                    ReDim fileDates(Files.GetUpperBound(0))
                     If Files.Length > 0 Then
 
                         For dateCounter = 0 To Files.GetUpperBound(0)
                             ' Sort by creation date.
-                            xX_Dates(dateCounter) = Files(dateCounter).CreationTime
+                            fileDates(dateCounter) = Files(dateCounter).CreationTime
                         Next dateCounter
-                        Array.Sort(xX_Dates, Files)
+                        Array.Sort(fileDates, Files)
 
                         i = 0
                         lMaxNumber = 0
@@ -116,8 +116,8 @@ Partial Public Class frmMain
                                 xmlDoc.Load(Files(fileCounter).FullName.ToString)
                                 sID = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/ID/text()").Value.ToString
                                 sSyntax = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/SyntaxVersion/text()").Value.ToString
-                                sTime = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/Date/text()").Value.ToString
-                                sDate = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/Time/text()").Value.ToString
+                                sDate = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/Date/text()").Value.ToString
+                                sTime = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/Time/text()").Value.ToString
                                 sSendingComputer = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/SendingComputer/text()").Value.ToString
                                 sSendingUser = xmlDoc.SelectSingleNode("AlertPackage/MessageHeader/SendingUser/text()").Value.ToString
 
@@ -127,7 +127,7 @@ Partial Public Class frmMain
                                 sTitleArgs = xmlDoc.SelectSingleNode("AlertPackage/Options/Title/text()").Value.ToString
                                 bMsgSoundCheck = xmlDoc.SelectSingleNode("AlertPackage/Options/SoundCheck/text()").Value
                                 bMsgTopOfScreen = xmlDoc.SelectSingleNode("AlertPackage/Options/OnTopCheck/text()").Value
-                                bMsgLockinVisible = xmlDoc.SelectSingleNode("AlertPackage/Options/OverrideCheck/text()").Value
+                                bMsgOverride = xmlDoc.SelectSingleNode("AlertPackage/Options/OverrideCheck/text()").Value
                                 bMsgLoginDisplay = False
                                 sMsgDeliveryMode = "Unicast"
                                 Try
@@ -138,13 +138,13 @@ Partial Public Class frmMain
 
                                 dMsgExpireDate = Now
 
-                                bMsgExpires = False
+                                bMsgDisplayForLoggedOnUsers = False
                                 Try
                                     Dim sExpireDate As String = xmlDoc.SelectSingleNode("AlertPackage/Options/ExpireDate/text()").Value.ToString
                                     Dim lDate As Long = Convert.ToInt64(sExpireDate)
                                     dMsgExpireDate = DateTime.FromBinary(lDate)
 
-                                    bMsgExpires = xmlDoc.SelectSingleNode("AlertPackage/Options/DisplayForLoggedOnUsers/text()").Value
+                                    bMsgDisplayForLoggedOnUsers = xmlDoc.SelectSingleNode("AlertPackage/Options/DisplayForLoggedOnUsers/text()").Value
                                 Catch ex As Exception
                                 End Try
 
@@ -186,7 +186,7 @@ Partial Public Class frmMain
                                 Dim arrayDistributionNodes() As DistNode
                                 arrayDistributionNodes = LoadDistributionDetail(xmlDoc)
 
-                                ArrayOfMessageLogs(i) = New MessageLog(sID, sSyntax, sTime, sDate, sRTFargs, sStyleargs, sAppearanceArgs, sTitleArgs, bMsgSoundCheck, bMsgTopOfScreen, bMsgLockinVisible, bMsgLoginDisplay, dMsgExpireDate, bMsgExpires, bDisplayAtEveryLogon, sMsgDeliveryMode, bMsgAutoClose, iCloseHrs, iCloseMinutes, rectLogWindowSize, AlertTargets, arrayDistributionNodes, sSendingComputer, sSendingUser)
+                                ArrayOfMessageLogs(i) = New MessageLog(sID, sSyntax, sDate, sTime, sRTFargs, sStyleargs, sAppearanceArgs, sTitleArgs, bMsgSoundCheck, bMsgTopOfScreen, bMsgOverride, bMsgLoginDisplay, dMsgExpireDate, bMsgDisplayForLoggedOnUsers, bDisplayAtEveryLogon, sMsgDeliveryMode, bMsgAutoClose, iCloseHrs, iCloseMinutes, rectLogWindowSize, AlertTargets, arrayDistributionNodes, sSendingComputer, sSendingUser)
                                 i = i + 1
 
                                 xmlDoc = Nothing

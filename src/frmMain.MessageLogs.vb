@@ -384,7 +384,7 @@ Partial Public Class frmMain
         Dim tmpFilesInfo() As FileInfo
         Dim tmpDirInfo As DirectoryInfo
         Dim nodes() As TargetNode
-        Dim newLogNode As MessageLog
+        Dim newLog As MessageLog
         Dim numOfNodes As Integer
         Dim hours As Integer
         Dim minutes As Integer
@@ -545,7 +545,7 @@ Partial Public Class frmMain
 
                     ' Create Class object for further processing...
 
-                    newLogNode = New MessageLog(sID, _
+                    newLog = New MessageLog(sID, _
                                                 sSyntaxVersion, _
                                                 sDate, _
                                                 sTime, _
@@ -571,7 +571,7 @@ Partial Public Class frmMain
                                                 sSendingUser)
 
                     xmlDoc = Nothing
-                    Return newLogNode
+                    Return newLog
 
                 Else
                     ' NO ACCESS to folder...
@@ -592,7 +592,7 @@ Partial Public Class frmMain
 
         Dim numOfDistNodes As Integer
         Dim tempDN() As DistNode
-        Dim lg(1) As DistNode
+        Dim failedResult(1) As DistNode
 
         ' Load Distribution Node
 
@@ -602,7 +602,7 @@ Partial Public Class frmMain
 
             ' Same count-then-fill pattern as the targets; each DistNode needs Name, Result and
             ' Detail children, or the fallback array is returned.
-            For Each xnode2 As XmlNode In XMLFile.SelectNodes("//DistNode")
+            For Each node As XmlNode In XMLFile.SelectNodes("//DistNode")
                 numOfDistNodes = numOfDistNodes + 1
             Next
 
@@ -610,9 +610,9 @@ Partial Public Class frmMain
 
             numOfDistNodes = 0
 
-            For Each xnode2 As XmlNode In XMLFile.SelectNodes("//DistNode")
+            For Each node As XmlNode In XMLFile.SelectNodes("//DistNode")
 
-                Dim xNode As XmlElement = CType(xnode2, XmlElement)
+                Dim xNode As XmlElement = CType(node, XmlElement)
 
                 tempDN(numOfDistNodes) = New DistNode(xNode.GetElementsByTagName("Name").Item(0).InnerText.ToString, _
                                                       xNode.GetElementsByTagName("Result").Item(0).InnerText.ToString, _
@@ -624,12 +624,12 @@ Partial Public Class frmMain
             Return tempDN
 
         Catch e As Exception
-            ' The failure result is a two-element array (lg(1) declares indices 0 and 1) holding
+            ' The failure result is a two-element array (failedResult(1) declares indices 0 and 1) holding
             ' Nothing, not an empty array, so callers must check entries for Nothing. Setting
-            ' lg(0) after the assignment still shows in the result because the array is shared by
+            ' failedResult(0) after the assignment still shows in the result because the array is shared by
             ' reference.
-            LoadDistributionDetail = lg
-            lg(0) = Nothing
+            LoadDistributionDetail = failedResult
+            failedResult(0) = Nothing
             Exit Function
 
         End Try

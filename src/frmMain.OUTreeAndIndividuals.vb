@@ -254,18 +254,18 @@ Partial Public Class frmMain
 
     Private Function AllChildsCheckedBelowNode(ByVal parentNode As TreeNode) As Boolean
         'This function checks that ALL nodes below this node are checked - if they are then we don't have to enumerate the children, just return the OU in the list - or the Group!
-        Dim sAnswer As Boolean = False 'We asume that the answer is "No" until we see all nodes are checked
+        Dim bAnswer As Boolean = False 'We asume that the answer is "No" until we see all nodes are checked
         ' Only direct children are examined, and the first unticked one ends the loop with False.
         ' A node with no children also gives False.
         For Each ChildNode As TreeNode In parentNode.Nodes
             If ChildNode.Checked Then
-                sAnswer = True
+                bAnswer = True
             Else
-                sAnswer = False
-                Return sAnswer
+                bAnswer = False
+                Return bAnswer
             End If
         Next
-        Return sAnswer
+        Return bAnswer
     End Function
 
     Private Function GetNumberFromBrackets(ByVal sText As String) As Integer
@@ -381,10 +381,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ListComputersORUser(ByVal sFilter As String, ByVal sType As String)
-        Dim iOUCount As Integer = 0
+        Dim iResultCount As Integer = 0
         Dim oDirEntry As DirectoryServices.DirectoryEntry
         Dim oDirSearcher As DirectoryServices.DirectorySearcher
-        Dim OUItems As System.DirectoryServices.SearchResultCollection
+        Dim srcResults As System.DirectoryServices.SearchResultCollection
         Try
             ' The search binds to the domain root, and Subtree scope covers every OU in the
             ' domain.
@@ -402,11 +402,11 @@ Partial Public Class frmMain
             End With
             WriteToDebugLog(oDirEntry.Path.ToString)
 
-            OUItems = oDirSearcher.FindAll()
-            iOUCount = OUItems.Count
-            WriteToDebugLog("Count: " & iOUCount.ToString)
+            srcResults = oDirSearcher.FindAll()
+            iResultCount = srcResults.Count
+            WriteToDebugLog("Count: " & iResultCount.ToString)
 
-            ResetProgressBar(iOUCount)
+            ResetProgressBar(iResultCount)
 
             lblBottomStatus.Text = "Loading " & sType.ToString & " from " & gsCurrentDomain
             WriteToDebugLog("Loading " & sType.ToString & " from " & gsCurrentDomain)
@@ -416,9 +416,9 @@ Partial Public Class frmMain
             lstViewADindividual.BeginUpdate()
             Me.Refresh()
 
-            ' A zero count falls through. Both loops below are skipped because they need iOUCount
+            ' A zero count falls through. Both loops below are skipped because they need iResultCount
             ' > 0.
-            If iOUCount = 0 Then
+            If iResultCount = 0 Then
                 WriteToDebugLog("No " & sType.ToString & " from " & gsCurrentDomain & " were located with the Search """ & txtADindNameSearch.Text.ToString & """")
                 GeneralError("No " & sType.ToString & " from " & gsCurrentDomain & " were located with the Search """ & txtADindNameSearch.Text.ToString & """", "You can list all " & sType.ToString & " by leaving the Name box empty and clicking Find.  Your item should then be listed.")
             End If
@@ -426,28 +426,28 @@ Partial Public Class frmMain
             Select Case sType
                 Case "Computers"
                     ' ListView List Columns - Adding Computer: Name, Description, Domain, sAMAccount
-                    If iOUCount > 0 Then
+                    If iResultCount > 0 Then
                         Dim sDescription As String
                         Dim iRowNumber As Integer
                         Dim lvRow As ListViewItem
-                        For iRowNumber = 0 To iOUCount - 1
+                        For iRowNumber = 0 To iResultCount - 1
                             Try
                                 WriteToDebugLog("[" & iRowNumber.ToString & "]")
-                                WriteToDebugLog(OUItems(iRowNumber).GetDirectoryEntry.Path.ToString)
+                                WriteToDebugLog(srcResults(iRowNumber).GetDirectoryEntry.Path.ToString)
                                 ' Name is the relative name, such as "CN=PC01". Substring(3) drops
                                 ' "CN=" and leaves "PC01".
-                                WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3))
+                                WriteToDebugLog("Name: " & srcResults(iRowNumber).GetDirectoryEntry.Name.Substring(3))
                                 'Add Computer Name
-                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3), 4) 'picComputer
+                                lvRow = lstViewADindividual.Items.Add(srcResults(iRowNumber).GetDirectoryEntry.Name.Substring(3), 4) 'picComputer
                                 'Add Description
-                                If OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
+                                If srcResults(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
                                     ' An unset Description is Nothing, and VB's = treats Nothing
                                     ' as equal to "". That case lands here, and ToString is never
                                     ' called on Nothing.
                                     lvRow.SubItems.Add("")
                                     WriteToDebugLog("Description Blank")
                                 Else
-                                    sDescription = OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value.ToString
+                                    sDescription = srcResults(iRowNumber).GetDirectoryEntry.Properties("Description").Value.ToString
                                     lvRow.SubItems.Add(sDescription)
                                     WriteToDebugLog("Description: " & sDescription.ToString)
                                 End If
@@ -464,24 +464,24 @@ Partial Public Class frmMain
                     End If
                 Case "Users"
                     ' ListView List Columns - Adding User: Name, Description, Domain, sAMAccount
-                    If iOUCount > 0 Then
+                    If iResultCount > 0 Then
                         Dim sDescription As String, sSAMAccountName As String
                         Dim iRowNumber As Integer
                         Dim lvRow As ListViewItem
-                        For iRowNumber = 0 To iOUCount - 1
+                        For iRowNumber = 0 To iResultCount - 1
                             lvRow = Nothing
                             Try
                                 WriteToDebugLog("[" & iRowNumber.ToString & "]")
-                                WriteToDebugLog(OUItems(iRowNumber).GetDirectoryEntry.Path.ToString)
-                                WriteToDebugLog("Name: " & OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3))
+                                WriteToDebugLog(srcResults(iRowNumber).GetDirectoryEntry.Path.ToString)
+                                WriteToDebugLog("Name: " & srcResults(iRowNumber).GetDirectoryEntry.Name.Substring(3))
                                 'Add Username
-                                lvRow = lstViewADindividual.Items.Add(OUItems(iRowNumber).GetDirectoryEntry.Name.Substring(3), 5) 'picUser
+                                lvRow = lstViewADindividual.Items.Add(srcResults(iRowNumber).GetDirectoryEntry.Name.Substring(3), 5) 'picUser
                                 'Add Description
-                                If OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
+                                If srcResults(iRowNumber).GetDirectoryEntry.Properties("Description").Value = "" Then
                                     lvRow.SubItems.Add("")
                                     WriteToDebugLog("Description Blank")
                                 Else
-                                    sDescription = OUItems(iRowNumber).GetDirectoryEntry.Properties("Description").Value.ToString
+                                    sDescription = srcResults(iRowNumber).GetDirectoryEntry.Properties("Description").Value.ToString
                                     lvRow.SubItems.Add(sDescription)
                                     WriteToDebugLog("Description: " & sDescription.ToString)
                                 End If
@@ -489,7 +489,7 @@ Partial Public Class frmMain
                                 lvRow.SubItems.Add(gsCurrentDomain)
                                 WriteToDebugLog("Domain: " & gsCurrentDomain.ToString)
                                 'Add sAMAccount
-                                sSAMAccountName = OUItems(iRowNumber).GetDirectoryEntry.Properties("sAMAccountName").Value.ToString
+                                sSAMAccountName = srcResults(iRowNumber).GetDirectoryEntry.Properties("sAMAccountName").Value.ToString
                                 lvRow.SubItems.Add(sSAMAccountName)
                                 WriteToDebugLog("sAMAccountName: " & sSAMAccountName.ToString)
                                 WriteToDebugLog("Status Bar: [Current " & ToolStripProgressBar.Value.ToString & "/Will Be " & (ToolStripProgressBar.Value + 1).ToString & "] Max " & ToolStripProgressBar.Maximum.ToString)
@@ -512,8 +512,8 @@ Partial Public Class frmMain
             lstViewADindividual.EndUpdate()
             oDirEntry = Nothing
             oDirSearcher = Nothing
-            If OUItems IsNot Nothing Then OUItems.Dispose()
-            OUItems = Nothing
+            If srcResults IsNot Nothing Then srcResults.Dispose()
+            srcResults = Nothing
         End Try
     End Sub
 

@@ -470,12 +470,12 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub butSaveTarget_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butSaveTarget.Click
 
-        Dim ex As PredefinedGroup
-        ex = LoadPredefinedGroup(Me.lblGroupOpenGuid.Text.ToString)
+        Dim predef As PredefinedGroup
+        predef = LoadPredefinedGroup(Me.lblGroupOpenGuid.Text.ToString)
 
-        If ex IsNot Nothing Then
-            ex.OverWriteNodes(Me.lstViewTargets)
-            If ex.SaveChanges() Then MsgBox("The Predefined Group " + ex.Name.ToString + " was updated successfully", MsgBoxStyle.Information, "EvraFen - Information")
+        If predef IsNot Nothing Then
+            predef.OverWriteNodes(Me.lstViewTargets)
+            If predef.SaveChanges() Then MsgBox("The Predefined Group " + predef.Name.ToString + " was updated successfully", MsgBoxStyle.Information, "EvraFen - Information")
         End If
         ' Save mode is reset even when the group was not found or the save failed.
         PreDefResetSaveMode()
@@ -544,7 +544,7 @@ Partial Public Class frmMain
             Me.lstViewDistDetail.Items.Clear()
 
             For Each lvSelItems In Me.lstViewLogs.SelectedItems
-                Dim iNodeCount As Integer
+                Dim iPassedCount As Integer
                 Dim iFailedCount As Integer
                 Dim ctr As Integer
                 Dim MsgLog As MessageLog
@@ -587,14 +587,14 @@ Partial Public Class frmMain
                         Me.ToolStripButtonExportCSV.Enabled = True
                         Me.lblDistNodesInfo.Visible = False
 
-                        iNodeCount = 0
+                        iPassedCount = 0
                         iFailedCount = 0
                         ' Only results of exactly "Passed" or "Failed" get a row and a count, and
                         ' any other result is listed nowhere. Image 8 marks a pass and 9 a
                         ' failure.
                         For Each LogDistributionDetail As DistNode In MsgLog.DistributionDetails
                             If LogDistributionDetail.Result.ToString = "Passed" Then
-                                iNodeCount = iNodeCount + 1
+                                iPassedCount = iPassedCount + 1
                                 ctr = Me.lstViewDistDetail.Items.Add(LogDistributionDetail.Name.ToString, 8).Index
                                 Me.lstViewDistDetail.Items(ctr).SubItems.Add(LogDistributionDetail.Result.ToString)
                                 Me.lstViewDistDetail.Items(ctr).SubItems.Add(LogDistributionDetail.Detail.ToString)
@@ -615,7 +615,7 @@ Partial Public Class frmMain
 
                         Next
 
-                        Me.ToolStripLabelPassed.Text = "Passed: " & iNodeCount.ToString
+                        Me.ToolStripLabelPassed.Text = "Passed: " & iPassedCount.ToString
                         Me.ToolStripLabelFailed.Text = "Failed: " & iFailedCount.ToString
                         Me.ToolStripLabelFailed.Visible = True
                         Me.ToolStripLabelPassed.Visible = True
@@ -637,10 +637,10 @@ Partial Public Class frmMain
 
     Private Sub butLogDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butLogDisplay.Click
 
-        Dim ex As MessageLog
-        ex = LoadMessageLog(Me.lblLogLoaded.Text.ToString)
-        If ex IsNot Nothing Then
-            PreviewMessage(ex)
+        Dim myLog As MessageLog
+        myLog = LoadMessageLog(Me.lblLogLoaded.Text.ToString)
+        If myLog IsNot Nothing Then
+            PreviewMessage(myLog)
         End If
 
     End Sub
@@ -648,11 +648,11 @@ Partial Public Class frmMain
     Private Sub butLogsBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butLogsBack.Click
 
         ' Back button only allows log unit index to go as low as zero
-        Dim gsLogsSplit() As String = Split(Me.gsLogDisplaying, ":")
+        Dim sLogsSplit() As String = Split(Me.gsLogDisplaying, ":")
         ' With giLogShowSize 10, "5:15" gives -5 and 5, which are clamped to "0:10". Both parts
         ' must parse as integers or CType throws.
-        Dim LogsLow As Integer = CType(gsLogsSplit(0), Integer) - Me.giLogShowSize
-        Dim LogsHigh As Integer = CType(gsLogsSplit(1), Integer) - Me.giLogShowSize
+        Dim LogsLow As Integer = CType(sLogsSplit(0), Integer) - Me.giLogShowSize
+        Dim LogsHigh As Integer = CType(sLogsSplit(1), Integer) - Me.giLogShowSize
         If LogsLow < 0 Then LogsLow = 0
         If LogsHigh <= Me.giLogShowSize Then LogsHigh = Me.giLogShowSize
         Me.gsLogDisplaying = LogsLow.ToString + ":" + LogsHigh.ToString
@@ -665,10 +665,10 @@ Partial Public Class frmMain
 
         ' Fwd button increases log set by log unit increment from high and low
         ' with exception handling for the highest log inclusive
-        Dim gsLogsSplit() As String = Split(Me.gsLogDisplaying, ":")
+        Dim sLogsSplit() As String = Split(Me.gsLogDisplaying, ":")
         ' No upper limit is applied here: "0:10" becomes "10:20" however many logs exist.
-        Dim LogsLow As Integer = CType(gsLogsSplit(0), Integer) + Me.giLogShowSize
-        Dim LogsHigh As Integer = CType(gsLogsSplit(1), Integer) + Me.giLogShowSize
+        Dim LogsLow As Integer = CType(sLogsSplit(0), Integer) + Me.giLogShowSize
+        Dim LogsHigh As Integer = CType(sLogsSplit(1), Integer) + Me.giLogShowSize
         Me.gsLogDisplaying = LogsLow.ToString + ":" + LogsHigh.ToString
         LogResetView()
         DisplayMessageLogs(Me.lstViewLogs)

@@ -218,8 +218,8 @@ Partial Public Class frmMain
 
         Dim iMovesRequired As Integer
 
-        Dim decTotalMovementHeight As Integer
-        Dim decTotalMovementWidth As Integer
+        Dim iTotalMovementHeight As Integer
+        Dim iTotalMovementWidth As Integer
 
         Select Case sAppearance
             Case "Slide from Left"
@@ -231,10 +231,10 @@ Partial Public Class frmMain
                 gptFormStartPosition = ptStart
 
                 'Calculate Moments required
-                decTotalMovementWidth = (gptFormEndPosition.X - gptFormStartPosition.X)
+                iTotalMovementWidth = (gptFormEndPosition.X - gptFormStartPosition.X)
                 'Movements is the total number of moves to fill the X movement with the resolution of pixelMovedEvery
                 'For every
-                iMovesRequired = (decTotalMovementWidth / giPopUpSpeed)
+                iMovesRequired = (iTotalMovementWidth / giPopUpSpeed)
                 'This value named decPercentage collects the amount of movements 3 / totalMovements
                 decPercentage = 100 / iMovesRequired
 
@@ -252,8 +252,8 @@ Partial Public Class frmMain
                 gptFormStartPosition = ptStart
 
                 'Calculate Moments required to reach target
-                decTotalMovementWidth = (gptFormStartPosition.X - gptFormEndPosition.X)
-                iMovesRequired = (decTotalMovementWidth / giPopUpSpeed)
+                iTotalMovementWidth = (gptFormStartPosition.X - gptFormEndPosition.X)
+                iMovesRequired = (iTotalMovementWidth / giPopUpSpeed)
                 decPercentage = 100 / iMovesRequired
 
                 'This will be the default resolution inbetween image movements
@@ -267,10 +267,10 @@ Partial Public Class frmMain
                 gptFormStartPosition = ptStart
 
                 'Calculate Movements required
-                decTotalMovementHeight = (gptFormEndPosition.Y - gptFormStartPosition.Y)
+                iTotalMovementHeight = (gptFormEndPosition.Y - gptFormStartPosition.Y)
                 'Movements is the total number of moves to fill the X movement with the resolution of pixelMovedEvery
                 'For every
-                iMovesRequired = (decTotalMovementHeight / giPopUpSpeed)
+                iMovesRequired = (iTotalMovementHeight / giPopUpSpeed)
                 'This value named decPercentage collects the amount of movements 3 / totalMovements
                 decPercentage = 100 / iMovesRequired
 
@@ -288,10 +288,10 @@ Partial Public Class frmMain
                 gptFormStartPosition = ptStart
 
                 'Calculate Moments required to reach target
-                decTotalMovementHeight = (gptFormStartPosition.Y - gptFormEndPosition.Y)
+                iTotalMovementHeight = (gptFormStartPosition.Y - gptFormEndPosition.Y)
                 'Movements is the total number of moves to fill the X movement with the resolution of pixelMovedEvery
                 'For every
-                iMovesRequired = (decTotalMovementHeight / giPopUpSpeed)
+                iMovesRequired = (iTotalMovementHeight / giPopUpSpeed)
                 'This value named decPercentage collects the amount of movements 3 / totalMovements
                 decPercentage = 100 / iMovesRequired
 

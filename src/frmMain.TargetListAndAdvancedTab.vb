@@ -512,7 +512,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Function GetRectangle(ByVal Point1 As Point, ByVal Point2 As Point, Optional ByVal ByValInflate As Integer = 0) As Rectangle
+    Private Function GetRectangle(ByVal Point1 As Point, ByVal Point2 As Point, Optional ByVal iInflate As Integer = 0) As Rectangle
         Dim x1, x2, y1, y2 As Integer
         ' The corners are sorted so the two points can be given in either order. For example,
         ' (235,185) and (115,95) give left 115, top 95, width 120, height 90.
@@ -535,7 +535,7 @@ Partial Public Class frmMain
         If y1 = y2 Then y2 += 1
         Dim Rect As Rectangle = Rectangle.FromLTRB(x1, y1, x2, y2)
         ' The rectangle grows on every side by the inflate amount. A negative amount shrinks it.
-        Rect.Inflate(ByValInflate, ByValInflate)
+        Rect.Inflate(iInflate, iInflate)
         Return Rect
     End Function
 

@@ -1,11 +1,11 @@
 Public Class frmQuestion
 
-  Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butYes.Click
+  Private Sub butYes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butYes.Click
     DialogResult = DialogResult.Yes
     Me.Close()
   End Sub
 
-  Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butNo.Click
+  Private Sub butNo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butNo.Click
     DialogResult = DialogResult.No
     Me.Close()
   End Sub
