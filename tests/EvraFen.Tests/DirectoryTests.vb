@@ -3,7 +3,7 @@ Imports System.Drawing
 Imports System.Text.RegularExpressions
 Imports EvraFen
 
-''' <summary>J7-J11 and J24: targets read from the directory (the slapd stand-in's example.local).</summary>
+''' <summary>Targets read from the directory (the slapd stand-in's example.local), and the directory security check.</summary>
 Public Class DirectoryTests
 
     Private Shared Function Names(ByVal lv As ListView) As String()

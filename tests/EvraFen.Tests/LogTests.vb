@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports EvraFen
 
 ''' <summary>
-''' J18 (Message Logs panel) and J19 (Resend and Recall), each test on logs of its own in a log folder
+''' The Message Logs panel and Resend and Recall, each test on logs of its own in a log folder
 ''' of its own, written by the program's own WritePKGFile as a send's completion writes them.
 ''' </summary>
 Public Class LogTests

@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Reflection
 
-''' <summary>J2 (open), J3 editor, J4 Advanced tab and the Custom window, J5 message files, J6 preview.</summary>
+''' <summary>Opening from the command line, the editor, the Advanced tab and the Custom window, message files, preview.</summary>
 Public Class MessageTests
     Implements IDisposable
 
@@ -56,7 +56,7 @@ Public Class MessageTests
                    End Sub)
     End Sub
 
-    ' ---- J3 editor ----
+    ' ---- Editor ----
 
     ''' <summary>"Hello world", with "world" made bold by the B button.</summary>
     Private Shared Sub BoldWorld()
@@ -131,7 +131,7 @@ Public Class MessageTests
         Assert.Contains("Unable to insert image format selected.", Program.Messages.Last())
     End Sub
 
-    ' ---- J4 Advanced tab ----
+    ' ---- Advanced tab ----
 
     <Fact>
     Public Sub TheCustomWindowIsDraggedByItsTitleBarAndDrawnThereWhenChosenAgain()
@@ -256,7 +256,7 @@ Public Class MessageTests
         Program.UI(Sub() Main.ChkAdvAutoClose.Checked = False)
     End Sub
 
-    ' ---- J5 message files ----
+    ' ---- Message files ----
 
     <Fact>
     Public Sub ASavedMessageOpensBackAfterNew()
@@ -358,7 +358,7 @@ Public Class MessageTests
         Assert.Equal(expires, Program.UI(Function() Main.DateTimePicker1.Value))
     End Sub
 
-    ' ---- J2 open from the command line ----
+    ' ---- Open from the command line ----
 
     <Fact>
     Public Sub TheMessageFileNamedOnTheCommandLineIsOpened()
@@ -384,7 +384,7 @@ Public Class MessageTests
         Assert.False(Main.gbAutoSendMessage)
     End Sub
 
-    ' ---- J6 preview ----
+    ' ---- Preview ----
 
     <Fact>
     Public Sub PreviewOpensAtTheStylesPlaceWithSound()

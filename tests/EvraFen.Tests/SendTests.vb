@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Reflection
 Imports System.Xml
 
-''' <summary>J15-J17 and J2: the Send tab, Multicast and Unicast sends to the ACE Client stand-ins
+''' <summary>The Send tab, Multicast and Unicast sends to the ACE Client stand-ins
 ''' of WS002 and WS003 (WS004 and SRV01 have none), and the command-line /SEND.</summary>
 Public Class SendTests
     Implements IDisposable
@@ -81,12 +81,12 @@ Public Class SendTests
                        m.ChkAdvFrom.Checked = True
                        m.txtAdvFrom.Text = "IT Department"
                    End Sub)
-        Prepare("J15 Summary", "Multicast", "Server maintenance tonight.", {"WS002", "Computer", "Computer Account"})
+        Prepare("Summary", "Multicast", "Server maintenance tonight.", {"WS002", "Computer", "Computer Account"})
         Dim shown As String() = Program.UI(Function() New String() {m.GroupBoxSendMessage.Text, m.rtbMessageSummary.Text, m.txtSendOptions.Text,
                                                                     String.Join(",", m.ListViewSendTargets.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & "/" & i.SubItems(1).Text)),
                                                                     m.gshapeMiniRectangle.IsEmpty.ToString})
         Program.UI(Sub() m.ChkAdvFrom.Checked = False)
-        Assert.Equal("Message Title:   J15 Summary", shown(0))
+        Assert.Equal("Message Title:   Summary", shown(0))
         Assert.StartsWith("Server maintenance tonight.", shown(1))
         Assert.EndsWith("From:  IT Department", shown(1).TrimEnd())
         Assert.Contains("Style: Centre Screen" & vbCrLf, shown(2))
@@ -97,18 +97,18 @@ Public Class SendTests
 
     <Fact>
     Public Sub MulticastSendReachesBothReceiversWithMatchingMD5AndIsLogged()
-        Prepare("J16 Multicast", "Multicast", Nothing, {"Sales Team", "Group", SalesTeam})
+        Prepare("Multicast send", "Multicast", Nothing, {"Sales Team", "Group", SalesTeam})
         Send()
         Assert.True(SendEnded())
         Dim guid As String = m.gsDistGuid
-        Assert.Equal("multicast " & guid & " J16 Multicast 1 MD5 OK", Received("ws002", guid))
-        Assert.Equal("multicast " & guid & " J16 Multicast 1 MD5 OK", Received("ws003", guid))
+        Assert.Equal("multicast " & guid & " Multicast send 1 MD5 OK", Received("ws002", guid))
+        Assert.Equal("multicast " & guid & " Multicast send 1 MD5 OK", Received("ws003", guid))
         Assert.True(File.Exists(m.gsMessageLogFilePath & guid & ".xml"))
     End Sub
 
     <Fact>
     Public Sub MulticastCancelStopsBetweenSegments()
-        Prepare("J16 Cancel", "Multicast", String.Join(vbLf, Enumerable.Range(1, 800).Select(Function(i) i & ". Server maintenance tonight at 22:00.")), {"Sales Team", "Group", SalesTeam})
+        Prepare("Cancelled send", "Multicast", String.Join(vbLf, Enumerable.Range(1, 800).Select(Function(i) i & ". Server maintenance tonight at 22:00.")), {"Sales Team", "Group", SalesTeam})
         Program.Answer(DialogResult.Yes)
         Program.UI(Sub()
                        GetType(EvraFen.frmMain).GetMethod("butSendSEND_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(m, {m, EventArgs.Empty})
@@ -122,7 +122,7 @@ Public Class SendTests
     ''' <summary>A multicast send whose source port is taken is told as an error, and the send ends as a cancelled one does.</summary>
     <Fact>
     Public Sub MulticastSendWithItsSourcePortTakenIsToldAndEnds()
-        Prepare("J16 Port taken", "Multicast", Nothing, {"Sales Team", "Group", SalesTeam})
+        Prepare("Port taken", "Multicast", Nothing, {"Sales Team", "Group", SalesTeam})
         Dim before As Integer = Program.Messages.Count
         Using taken As New Net.Sockets.UdpClient() With {.ExclusiveAddressUse = True}
             taken.Client.Bind(New Net.IPEndPoint(Net.IPAddress.Any, m.giUDPSourcePort))
@@ -136,12 +136,12 @@ Public Class SendTests
 
     <Fact>
     Public Sub UnicastSendDeliversToEachComputerAndSummarisesPassedAndFailed()
-        Prepare("J17 Unicast", "Unicast", Nothing, {"Sales Team", "Group", SalesTeam}, {"WS004", "Computer", "Computer Account"})
+        Prepare("Unicast send", "Unicast", Nothing, {"Sales Team", "Group", SalesTeam}, {"WS004", "Computer", "Computer Account"})
         Send()
         Assert.Equal({"Passed: 2", "Failed: 1", "WS002 Message Sent Successfully", "WS003 Message Sent Successfully", "WS004 Connection refused"}, Summary())
         Dim guid As String = m.gsDistGuid
-        Assert.Equal("127.0.10.2 " & guid & " J17 Unicast 1 MD5 OK", Received("ws002", guid))
-        Assert.Equal("127.0.10.3 " & guid & " J17 Unicast 1 MD5 OK", Received("ws003", guid))
+        Assert.Equal("127.0.10.2 " & guid & " Unicast send 1 MD5 OK", Received("ws002", guid))
+        Assert.Equal("127.0.10.3 " & guid & " Unicast send 1 MD5 OK", Received("ws003", guid))
         Dim log As New XmlDocument()
         log.Load(m.gsMessageLogFilePath & guid & ".xml")
         Assert.Equal({"WS002 Passed", "WS003 Passed", "WS004 Failed"}, log.SelectNodes("/AlertPackage/DistributionData/DistNode").Cast(Of XmlElement)().Select(Function(n) n("Name").InnerText & " " & n("Result").InnerText))
@@ -151,8 +151,8 @@ Public Class SendTests
     <InlineData("Multicast", "multicast")>
     <InlineData("Unicast", "127.0.10.2")>
     Public Sub CommandLineSendSendsTheFileAndExitsWhileAMissingFileIsIgnored(ByVal mode As String, ByVal where As String)
-        Dim title As String = "J2 " & Guid.NewGuid().ToString("N")
-        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "evrafen-j2-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim title As String = "Command line " & Guid.NewGuid().ToString("N")
+        Dim dir As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "evrafen-command-line-" & Guid.NewGuid().ToString("N"))).FullName
         Prepare(title, mode, Nothing, {"Sales Team", "Group", SalesTeam})
         Program.UI(Sub() m.WriteMessageFile(Path.Combine(dir, "message.alt")))
         Dim sent As Process = StartEvraFen(dir, "message.alt /SEND")
@@ -221,7 +221,7 @@ Public Class SendTests
 
     <Fact>
     Public Sub UnicastListHoldsEachComputerOnceFromComputersGroupsOUsAndDomains()
-        Prepare("J17 List", "Unicast", Nothing, {"ws002", "Computer", "Computer Account"}, {"Sales Team", "Group", SalesTeam},
+        Prepare("Unicast list", "Unicast", Nothing, {"ws002", "Computer", "Computer Account"}, {"Sales Team", "Group", SalesTeam},
                 {"IT (2 Computers)", "Organizational Unit", "Computers: OU=IT,DC=example,DC=local"},
                 {"Sales (1 Users)", "Organizational Unit", "Users: OU=Sales,DC=example,DC=local"},
                 {"Alice Jones", "User", "CN=Alice Jones,OU=Sales,DC=example,DC=local"}, {"EXAMPLE", "Domain", ""})
@@ -232,7 +232,7 @@ Public Class SendTests
     <Fact>
     Public Sub UnicastWithFewerPipesThanComputersStillSendsToEach()
         Program.UI(Sub() m.giMaxPipesAllowed = 1)
-        Prepare("J17 One Pipe", "Unicast", Nothing, {"WS002", "Computer", "Computer Account"}, {"WS004", "Computer", "Computer Account"}, {"WS003", "Computer", "Computer Account"})
+        Prepare("One pipe", "Unicast", Nothing, {"WS002", "Computer", "Computer Account"}, {"WS004", "Computer", "Computer Account"}, {"WS003", "Computer", "Computer Account"})
         Send()
         Assert.Equal({"Passed: 2", "Failed: 1", "WS002 Message Sent Successfully", "WS004 Connection refused", "WS003 Message Sent Successfully"}, Summary())
         Assert.NotNull(Received("ws003", m.gsDistGuid))
@@ -265,7 +265,7 @@ Public Class SendTests
 
     <Fact>
     Public Sub ExpiredShowAtLoginDateOnlyWarns()
-        Prepare("J16 Expired", "Multicast", Nothing, {"Sales Team", "Group", SalesTeam})
+        Prepare("Expired", "Multicast", Nothing, {"Sales Team", "Group", SalesTeam})
         Program.UI(Sub()
                        m.chkadvShowAtLogin.Checked = True
                        m.DateTimePicker1.Value = Now.AddDays(-1)
@@ -275,7 +275,7 @@ Public Class SendTests
         Assert.Contains("has already Expired", Program.Messages(Program.Messages.Count - 2))
         Assert.Contains("Are you sure you want to Send this Message?", Program.Messages.Last())
         Assert.True(SendEnded())
-        Assert.EndsWith(" J16 Expired 1 MD5 OK", Received("ws002", m.gsDistGuid))
+        Assert.EndsWith(" Expired 1 MD5 OK", Received("ws002", m.gsDistGuid))
     End Sub
 
     <Fact>

@@ -1,4 +1,4 @@
-''' <summary>J1: the program's own start path.</summary>
+''' <summary>The program's own start path.</summary>
 Public Class StartTests
 
     <Fact>

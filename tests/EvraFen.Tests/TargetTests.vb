@@ -116,7 +116,7 @@ Friend Module Targets
     End Class
 End Module
 
-''' <summary>J12-J14: the target list, targeting by Predefined Group, and the Predefined Groups panel.</summary>
+''' <summary>The target list, targeting by Predefined Group, and the Predefined Groups panel.</summary>
 Public Class TargetTests
     Private Const WS002 As String = "WS002|Computer|example.local|Computer Account"
     Private Const SITE As String = "Branch-Site|Site|N/A|127.0.20.0/24"
