@@ -40,102 +40,102 @@ Public Class MessageLog
 
     Public ReadOnly Property ID() As String
         Get
-            Return (mID.ToString())
+            Return mID
         End Get
     End Property
     Public ReadOnly Property SyntaxVer() As String
         Get
-            Return (mSyntaxVer.ToString())
+            Return mSyntaxVer
         End Get
     End Property
     Public ReadOnly Property DateSent() As String
         Get
-            Return (mDate.ToString())
+            Return mDate
         End Get
     End Property
     Public ReadOnly Property TimeSent() As String
         Get
-            Return (mTime.ToString())
+            Return mTime
         End Get
     End Property
     Public ReadOnly Property MessageRTF() As String
         Get
-            Return (mRTF.ToString())
+            Return mRTF
         End Get
     End Property
     Public ReadOnly Property Style() As String
         Get
-            Return (mOptStyle.ToString())
+            Return mOptStyle
         End Get
     End Property
     Public ReadOnly Property Appearance() As String
         Get
-            Return (mOptAppearance.ToString())
+            Return mOptAppearance
         End Get
     End Property
     Public ReadOnly Property Title() As String
         Get
-            Return (mOptTitle.ToString())
+            Return mOptTitle
         End Get
     End Property
     Public ReadOnly Property SoundCheck() As Boolean
         Get
-            Return (mOptSoundCheck)
+            Return mOptSoundCheck
         End Get
     End Property
     Public ReadOnly Property OnTopCheck() As Boolean
         Get
-            Return (mOptOnTopCheck)
+            Return mOptOnTopCheck
         End Get
     End Property
     Public ReadOnly Property OverrideCheck() As Boolean
         Get
-            Return (mOptOverrideCheck)
+            Return mOptOverrideCheck
         End Get
     End Property
     Public ReadOnly Property DisplayAtLogin() As Boolean
         Get
-            Return (mOptDisplayAtLogin)
+            Return mOptDisplayAtLogin
         End Get
     End Property
     Public ReadOnly Property ExpireDateTime() As DateTime
         Get
-            Return (mOptExpireDateTime)
+            Return mOptExpireDateTime
         End Get
     End Property
     Public ReadOnly Property DisplayForCurrentUsers() As Boolean
         Get
-            Return (mOptDisplayCurrentLoggedOnUsers)
+            Return mOptDisplayCurrentLoggedOnUsers
         End Get
     End Property
     Public ReadOnly Property DisplayAtEveryLogin() As Boolean
         Get
-            Return (mOptDisplayAtEveryLogin)
+            Return mOptDisplayAtEveryLogin
         End Get
     End Property
     Public ReadOnly Property MessageDeliveryMode() As String
         Get
-            Return (mOptMessageDeliveryMode.ToString())
+            Return mOptMessageDeliveryMode
         End Get
     End Property
     Public ReadOnly Property AutoCloseCheck() As Boolean
         Get
-            Return (mOptAutoCloseCheck)
+            Return mOptAutoCloseCheck
         End Get
     End Property
     Public ReadOnly Property CloseHours() As Integer
         Get
-            Return (mOptCloseHours)
+            Return mOptCloseHours
         End Get
     End Property
     Public ReadOnly Property CloseMinutes() As Integer
         Get
-            Return (mOptCloseMinutes)
+            Return mOptCloseMinutes
         End Get
     End Property
     Public ReadOnly Property WindowView() As Drawing.Rectangle
         Get
-            Return (mOptWindow)
+            Return mOptWindow
         End Get
     End Property
 
@@ -144,25 +144,25 @@ Public Class MessageLog
     ''' </summary>
     Public ReadOnly Property Nodes() As TargetNode()
         Get
-            Return (mNodes)
+            Return mNodes
         End Get
     End Property
 
     Public ReadOnly Property DistributionDetails() As DistNode()
         Get
-            Return (mDistNode)
+            Return mDistNode
         End Get
     End Property
 
     Public ReadOnly Property SendingComputer() As String
         Get
-            Return (mSendingComputer)
+            Return mSendingComputer
         End Get
     End Property
 
     Public ReadOnly Property SendingUser() As String
         Get
-            Return (mSendingUser)
+            Return mSendingUser
         End Get
     End Property
 

@@ -49,7 +49,7 @@ Partial Public Class frmMain
 
     'popup timer speed
     Public giPopUpSpeed As Integer = 10
-    Public giTransPercentagePerMove As Decimal = 0
+    Public gdecTransPercentagePerMove As Decimal = 0
 
     'configuration
     Public gMulticastGroupAddress As IPAddress = IPAddress.Parse(My.Settings.MulticastIPAddress.ToString)

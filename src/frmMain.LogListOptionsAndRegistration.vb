@@ -24,8 +24,8 @@ Partial Public Class frmMain
             Dim ThisDir As System.IO.DirectoryInfo
             Dim Files As System.IO.FileInfo()
             Dim sParts() As String
-            Dim lMaxNumber As Integer
-            Dim lMinNumber As Integer
+            Dim iMaxNumber As Integer
+            Dim iMinNumber As Integer
             Dim i As Integer
             Dim fileDates() As DateTime
 
@@ -70,32 +70,32 @@ Partial Public Class frmMain
                         Array.Sort(fileDates, Files)
 
                         i = 0
-                        lMaxNumber = 0
+                        iMaxNumber = 0
                         If gsLogDisplaying = "NEWEST" Then
-                            lMaxNumber = Files.Length
-                            lMinNumber = lMaxNumber - giLogShowSize
-                            If lMinNumber < 0 Then lMinNumber = 0
+                            iMaxNumber = Files.Length
+                            iMinNumber = iMaxNumber - giLogShowSize
+                            If iMinNumber < 0 Then iMinNumber = 0
                         End If
                         If gsLogDisplaying IsNot "NEWEST" Then
                             sParts = Split(gsLogDisplaying, ":")
-                            lMinNumber = sParts(0)
-                            lMaxNumber = sParts(1)
-                            If lMaxNumber > Files.Length Then lMaxNumber = Files.Length
-                            If lMinNumber > lMaxNumber - giLogShowSize Then lMinNumber = lMaxNumber - giLogShowSize
+                            iMinNumber = sParts(0)
+                            iMaxNumber = sParts(1)
+                            If iMaxNumber > Files.Length Then iMaxNumber = Files.Length
+                            If iMinNumber > iMaxNumber - giLogShowSize Then iMinNumber = iMaxNumber - giLogShowSize
                         End If
-                        If lMaxNumber = Files.Length Then
+                        If iMaxNumber = Files.Length Then
                             butLogsFwd.Enabled = False
                         Else
                             butLogsFwd.Enabled = True
                         End If
-                        If lMinNumber = 0 Then
+                        If iMinNumber = 0 Then
                             butLogsBack.Enabled = False
                         Else
                             butLogsBack.Enabled = True
                         End If
 
-                        gsLogDisplaying = lMinNumber.ToString & ":" & lMaxNumber.ToString
-                        lblLogsNumber.Text = "Displaying (" & (lMinNumber + 1).ToString & "-" & lMaxNumber.ToString & ")  of " & Files.Length.ToString & " logs"
+                        gsLogDisplaying = iMinNumber.ToString & ":" & iMaxNumber.ToString
+                        lblLogsNumber.Text = "Displaying (" & (iMinNumber + 1).ToString & "-" & iMaxNumber.ToString & ")  of " & Files.Length.ToString & " logs"
 
                         Dim arraysize As Integer = 0
                         If Files.Length < giLogShowSize Then
@@ -110,7 +110,7 @@ Partial Public Class frmMain
                         lblBottomStatus.Text = "Loading Message Logs"
                         Me.Refresh()
                         For fileCounter = 0 To Files.GetUpperBound(0)
-                            If fileCounter >= lMinNumber And fileCounter < lMaxNumber Then
+                            If fileCounter >= iMinNumber And fileCounter < iMaxNumber Then
                                 xmlDoc = New XmlDocument
                                 xmlDoc.XmlResolver = Nothing
                                 xmlDoc.Load(Files(fileCounter).FullName.ToString)
@@ -169,16 +169,16 @@ Partial Public Class frmMain
                                 Next
 
                                 ReDim AlertTargets(counter - 1)
-                                Dim masterNode As XmlElement
-                                Dim MasternodeList As System.Xml.XmlNode
+                                Dim xmlTargetElement As XmlElement
+                                Dim xmlTarget As System.Xml.XmlNode
                                 counter = 0
-                                For Each MasternodeList In xmlDoc.SelectNodes("//Target")
-                                    masterNode = DirectCast(MasternodeList, XmlElement)
-                                    AlertTargets(counter) = New TargetNode(masterNode.GetElementsByTagName("Name"). _
-                                    Item(0).InnerText.ToString, masterNode.GetElementsByTagName("Type"). _
+                                For Each xmlTarget In xmlDoc.SelectNodes("//Target")
+                                    xmlTargetElement = DirectCast(xmlTarget, XmlElement)
+                                    AlertTargets(counter) = New TargetNode(xmlTargetElement.GetElementsByTagName("Name"). _
+                                    Item(0).InnerText.ToString, xmlTargetElement.GetElementsByTagName("Type"). _
                                     Item(0).InnerText.ToString, _
-                                    masterNode.GetElementsByTagName("Domain"). _
-                                    Item(0).InnerText.ToString, masterNode.GetElementsByTagName("Detail"). _
+                                    xmlTargetElement.GetElementsByTagName("Domain"). _
+                                    Item(0).InnerText.ToString, xmlTargetElement.GetElementsByTagName("Detail"). _
                                     Item(0).InnerText.ToString)
                                     counter = counter + 1
                                 Next

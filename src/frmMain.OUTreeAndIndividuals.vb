@@ -342,8 +342,8 @@ Partial Public Class frmMain
                 ' An empty box lists everything, but only after confirmation. Answering No leaves
                 ' the list cleared and the button text unchanged.
                 If txtADindNameSearch.Text = "" Then
-                    Dim X As MsgBoxResult = MsgBox("You have chosen to show all Computers from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "EvraFen - Information")
-                    If X = MsgBoxResult.Yes Then
+                    Dim msgReturn As MsgBoxResult = MsgBox("You have chosen to show all Computers from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "EvraFen - Information")
+                    If msgReturn = MsgBoxResult.Yes Then
                         ListComputersORUser("(objectCategory=Computer)", "Computers")
                         butADindividualAdd.Text = "Add Computer >"
                     End If
@@ -356,8 +356,8 @@ Partial Public Class frmMain
                 End If
             Case "Users (Search via Name)"
                 If txtADindNameSearch.Text = "" Then
-                    Dim X As MsgBoxResult = MsgBox("You have chosen to show all Users from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "EvraFen - Information")
-                    If X = MsgBoxResult.Yes Then
+                    Dim msgReturn As MsgBoxResult = MsgBox("You have chosen to show all Users from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "EvraFen - Information")
+                    If msgReturn = MsgBoxResult.Yes Then
                         ListComputersORUser("(&(objectCategory=Person)(objectClass=User))", "Users")
                         butADindividualAdd.Text = "Add User >"
                     End If
@@ -367,8 +367,8 @@ Partial Public Class frmMain
                 End If
             Case "Users (Search via Username)"
                 If txtADindNameSearch.Text = "" Then
-                    Dim X As MsgBoxResult = MsgBox("You have chosen to show all Users from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "EvraFen - Information")
-                    If X = MsgBoxResult.Yes Then
+                    Dim msgReturn As MsgBoxResult = MsgBox("You have chosen to show all Users from Active Directory.  This can take some time to process for large domains." & vbNewLine & "Are you sure you wish to Continue?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "EvraFen - Information")
+                    If msgReturn = MsgBoxResult.Yes Then
                         ListComputersORUser("(&(objectCategory=Person)(objectClass=User))", "Users")
                         butADindividualAdd.Text = "Add User >"
                     End If

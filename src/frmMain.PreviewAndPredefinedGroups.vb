@@ -239,7 +239,7 @@ Partial Public Class frmMain
                 decPercentage = 100 / iMovesRequired
 
                 'Store a value in percentages that determines the amount of percentage per move
-                giTransPercentagePerMove = decPercentage * 0.01
+                gdecTransPercentagePerMove = decPercentage * 0.01
             Case "Slide from Right"
                 'Start value
                 ptStart.X = System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width
@@ -257,7 +257,7 @@ Partial Public Class frmMain
                 decPercentage = 100 / iMovesRequired
 
                 'This will be the default resolution inbetween image movements
-                giTransPercentagePerMove = decPercentage * 0.01
+                gdecTransPercentagePerMove = decPercentage * 0.01
             Case "Slide from Top"
                 'Start value
                 ptStart.X = gptFormEndPosition.X
@@ -275,7 +275,7 @@ Partial Public Class frmMain
                 decPercentage = 100 / iMovesRequired
 
                 'Store a value in percentages that determines the amount of percentage per move
-                giTransPercentagePerMove = decPercentage * 0.01
+                gdecTransPercentagePerMove = decPercentage * 0.01
             Case "Slide from Bottom"
                 'Start value
                 ptStart.X = gptFormEndPosition.X
@@ -296,9 +296,9 @@ Partial Public Class frmMain
                 decPercentage = 100 / iMovesRequired
 
                 'Store a value in percentages that determines the amount of percentage per move
-                giTransPercentagePerMove = decPercentage * 0.01
+                gdecTransPercentagePerMove = decPercentage * 0.01
             Case "Instant"
-                ' Instant leaves giTransPercentagePerMove as the previous preview set it. Any
+                ' Instant leaves gdecTransPercentagePerMove as the previous preview set it. Any
                 ' appearance not listed here leaves both the start point and the step from the
                 ' previous call.
                 gptFormStartPosition = gptFormEndPosition
@@ -307,7 +307,7 @@ Partial Public Class frmMain
                 '1% movement allows the percentages to move frmPreview.<Location>
                 'nice and smoothly.  Not sure how well it works on the X or y and
                 'Width or Height.  May be too smooth to notice.
-                giTransPercentagePerMove = 0.01
+                gdecTransPercentagePerMove = 0.01
         End Select
     End Sub
 

@@ -217,8 +217,8 @@ Partial Public Class frmMain
             ' Multicast packages are cut at 10240 bytes each, and each one goes out as a single
             ' UDP datagram of its XML text.
             Dim currentSegmentNumber As Integer = 1
-            Dim pckNumber As Integer = 0
-            Dim iUDPSegment As Integer
+            Dim iProgressPercent As Integer = 0
+            Dim iBytesSent As Integer
 
             'Send all of the packages over UDP
             For Each pkg As Multicast.MessagePackage In pkgs
@@ -226,21 +226,21 @@ Partial Public Class frmMain
                 ' Progress is the segment being sent over the total, as a percentage. For example,
                 ' segment 2 of 3 gives 66.67, which CInt turns into 67. The clamp keeps the value
                 ' at or below 100.
-                pckNumber = CInt((currentSegmentNumber / pkgs(0).NumberOfSegments) * 100)
-                If pckNumber > 100 Then
-                    pckNumber = 100
+                iProgressPercent = CInt((currentSegmentNumber / pkgs(0).NumberOfSegments) * 100)
+                If iProgressPercent > 100 Then
+                    iProgressPercent = 100
                 End If
 
                 'Update the progress bar on the frmSend
-                BackgroundWorkerSendMulticast.ReportProgress(pckNumber)
+                BackgroundWorkerSendMulticast.ReportProgress(iProgressPercent)
 
                 Dim sendbuf() As Byte = encoding.GetBytes(pkg.GetXml())
 
-                iUDPSegment = gUdpClient.Send(sendbuf, sendbuf.Length, gGroupEP) 'Send message segment
+                iBytesSent = gUdpClient.Send(sendbuf, sendbuf.Length, gGroupEP) 'Send message segment
 
                 ' A negative byte count is turned into an exception so the Catch below logs it and
                 ' cancels the worker.
-                If iUDPSegment < 0 Then Throw New Exception("sendBytes was < 0")
+                If iBytesSent < 0 Then Throw New Exception("sendBytes was < 0")
 
                 ' Cancellation is only checked after a datagram has gone out, so a cancel takes
                 ' effect between segments and the one being sent is never cut short.

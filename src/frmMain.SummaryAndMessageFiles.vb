@@ -160,39 +160,39 @@ Partial Public Class frmMain
         ' picMiniWindow is 133 x 107
         ' picboxAdvDisplay is 465 x 300
         ' ---------------------------------------------------------------------------------
-        Const iRealScreen_X_Denomintor As Double = 3.5
-        Const iRealScreen_Y_Denomintor As Double = 2.79
+        Const REAL_SCREEN_X_DENOMINATOR As Double = 3.5
+        Const REAL_SCREEN_Y_DENOMINATOR As Double = 2.79
         Dim iShapeSmallX As Integer
         Dim iShapeSmallY As Integer
 
         ' Scales from picboxAdvDisplay size to 133 x 107 in two stages, e.g. X = 350 gives 350 /
         ' 3.5 = 100, then 100 * 1.33 = 133; Y = 279 gives 279 / 2.79 = 100, then 100 * 1.07 = 107.
         ' CInt rounds halves to even.
-        iShapeSmallX = CInt(TheRectangle.X / iRealScreen_X_Denomintor)
-        iShapeSmallY = CInt(TheRectangle.Y / iRealScreen_Y_Denomintor)
+        iShapeSmallX = CInt(TheRectangle.X / REAL_SCREEN_X_DENOMINATOR)
+        iShapeSmallY = CInt(TheRectangle.Y / REAL_SCREEN_Y_DENOMINATOR)
         Dim iShapeSmall2X As Integer
         Dim iShapeSmall2Y As Integer
-        iShapeSmall2X = CInt((TheRectangle.X + TheRectangle.Width) / iRealScreen_X_Denomintor)
-        iShapeSmall2Y = CInt((TheRectangle.Y + TheRectangle.Height) / iRealScreen_Y_Denomintor)
+        iShapeSmall2X = CInt((TheRectangle.X + TheRectangle.Width) / REAL_SCREEN_X_DENOMINATOR)
+        iShapeSmall2Y = CInt((TheRectangle.Y + TheRectangle.Height) / REAL_SCREEN_Y_DENOMINATOR)
 
-        Dim pPointZero As Point
-        Dim pPointOne As Point
+        Dim pBottomRight As Point
+        Dim pTopLeft As Point
 
         ' Scale mini Rectangle when displaying smaller rectangle in mini-monitor
         ' ----------------------------------------------------------------------
-        Dim iNewRealScreen_X_Denomintor As Decimal = 1.33D
-        Dim iNewRealScreen_Y_Denomintor As Decimal = 1.07D
+        Dim decMiniScreenXFactor As Decimal = 1.33D
+        Dim decMiniScreenYFactor As Decimal = 1.07D
 
         ' Set new rectangle values in original point style format
         '--------------------------------------------------------
-        pPointOne.X = Convert.ToInt32(iShapeSmallX * iNewRealScreen_X_Denomintor)
-        pPointOne.Y = Convert.ToInt32(iShapeSmallY * iNewRealScreen_Y_Denomintor)
-        pPointZero.X = Convert.ToInt32(iShapeSmall2X * iNewRealScreen_X_Denomintor)
-        pPointZero.Y = Convert.ToInt32(iShapeSmall2Y * iNewRealScreen_Y_Denomintor)
+        pTopLeft.X = Convert.ToInt32(iShapeSmallX * decMiniScreenXFactor)
+        pTopLeft.Y = Convert.ToInt32(iShapeSmallY * decMiniScreenYFactor)
+        pBottomRight.X = Convert.ToInt32(iShapeSmall2X * decMiniScreenXFactor)
+        pBottomRight.Y = Convert.ToInt32(iShapeSmall2Y * decMiniScreenYFactor)
 
         ' Update globally available shape information
         '----------------------------------------------------------
-        gshapeMiniRectangle = GetRectangle(pPointOne, pPointZero, 0)
+        gshapeMiniRectangle = GetRectangle(pTopLeft, pBottomRight, 0)
 
         picMiniWindow.Invalidate(gshapeMiniRectangle)
         picMiniWindow.Refresh()
@@ -388,14 +388,14 @@ Partial Public Class frmMain
             ListViewSendTargets.Items.Clear()
             ' Add the Target listing to the listview used for the Target Screen
             '-------------------------------------------------------------------------------
-            Dim seltable As XmlNode
+            Dim selnode As XmlNode
             Dim selelement As XmlElement
             Dim TempResult As Integer
 
             lstViewTargets.BeginUpdate()
             ' "//Target" matches Target elements at any depth, not only under TargetList.
-            For Each seltable In alertXMLdocument.SelectNodes("//Target")
-                selelement = CType(seltable, XmlElement)
+            For Each selnode In alertXMLdocument.SelectNodes("//Target")
+                selelement = CType(selnode, XmlElement)
                 ' Add each row and subitems into the first tab's Target listing (Specify Targets tab)
                 '--------------------------------------------------------------------------------
                 ' Add in Types (each type of Target) Organizational Unit -> Site -> Group -> Domain -> 

@@ -15,23 +15,23 @@ Partial Public Class frmMain
 
         'Adds individuals to the targetlist
 
-        Dim lstViewItems As ListViewItem
+        Dim lstViewItem As ListViewItem
 
         If lstViewADindividual.SelectedItems.Count = 0 Then
 
         Else
-            For Each lstViewItems In lstViewADindividual.SelectedItems
+            For Each lstViewItem In lstViewADindividual.SelectedItems
 
                 Dim nodeImageString As String
-                nodeImageString = lstViewItems.ImageIndex.ToString
+                nodeImageString = lstViewItem.ImageIndex.ToString
 
                 ' The image index tells computers (4) from users (5). Rows with any other index
                 ' are skipped. Computers get a fixed detail text, while users take theirs from the
                 ' fourth column.
                 If nodeImageString = "4" Then
-                    PopulateTargetList(lstViewItems.Text, "Computer", lstViewItems.SubItems(2).Text.ToString, "Computer Account", lstViewTargets, True)
+                    PopulateTargetList(lstViewItem.Text, "Computer", lstViewItem.SubItems(2).Text.ToString, "Computer Account", lstViewTargets, True)
                 ElseIf nodeImageString = "5" Then
-                    PopulateTargetList(lstViewItems.Text, "User", lstViewItems.SubItems(2).Text.ToString, lstViewItems.SubItems(3).Text.ToString, lstViewTargets, True)
+                    PopulateTargetList(lstViewItem.Text, "User", lstViewItem.SubItems(2).Text.ToString, lstViewItem.SubItems(3).Text.ToString, lstViewTargets, True)
 
                 End If
             Next
@@ -158,7 +158,7 @@ Partial Public Class frmMain
 
         'Removes selected items from the targetlist
 
-        Dim lstViewItems As ListViewItem
+        Dim lstViewItem As ListViewItem
         Dim lstViewTarget As ListView
 
         lstViewTarget = lstViewTargets
@@ -167,8 +167,8 @@ Partial Public Class frmMain
 
 
         Else
-            For Each lstViewItems In lstViewTarget.SelectedItems
-                RemoveFromTargetList(lstViewItems, lstViewTarget)
+            For Each lstViewItem In lstViewTarget.SelectedItems
+                RemoveFromTargetList(lstViewItem, lstViewTarget)
             Next
         End If
 

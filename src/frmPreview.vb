@@ -40,7 +40,7 @@ Public Class frmPreview
   Private Sub MoveTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MoveTimer.Tick
     ' Opacity rises on every tick in every style; the form caps it at 1, so the Fade In test does
     ' come true.
-    Me.Opacity += Convert.ToDouble(frmMain.giTransPercentagePerMove)
+    Me.Opacity += Convert.ToDouble(frmMain.gdecTransPercentagePerMove)
     '
     ' See which PopUp screen style was selected
     '
