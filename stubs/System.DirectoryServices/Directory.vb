@@ -1,7 +1,9 @@
 ' A stand-in for System.DirectoryServices (ADSI's LDAP provider): the LDAP work shared by DirectoryEntry and
 ' DirectorySearcher. It is done by Novell.Directory.Ldap (Mono's GAC) over one connection to the directory server
 ' named by the environment variable EVRAFEN_LDAP_SERVER (host or host:port), by default this machine's
-' 127.0.0.1:389, where ADSI would locate a domain controller of the logon domain.
+' 127.0.0.1:389, where ADSI would locate a domain controller of the logon domain. The connection is closed when the
+' process exits, before Mono ends its threads: Mono's abort of the library's reader thread, blocked in a socket
+' receive, can be lost, and the process then waits for that thread for ever.
 Imports Novell.Directory.Ldap
 
 Friend Module Directory
@@ -13,6 +15,7 @@ Friend Module Directory
             Dim server() As String = (If(Environment.GetEnvironmentVariable("EVRAFEN_LDAP_SERVER"), "127.0.0.1") & ":389").Split(":"c)
             Connection = New LdapConnection()
             Connection.Connect(server(0), CInt(server(1)))
+            AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf Connection.Disconnect
         End If
         Dim constraints As New LdapSearchConstraints(Connection.SearchConstraints)
         constraints.MaxResults = sizeLimit
